@@ -1,0 +1,44 @@
+Option Strict Off
+Option Explicit On
+
+Public Class clsRegKey
+    Private m_key As Microsoft.Win32.RegistryKey
+
+    ''' <summary>
+    ''' Opens the key for writing, first under the current user and then under the local machine. If
+    ''' neither hive has it, m_key stays Nothing.
+    ''' </summary>
+    Public Sub New(ByRef subKey As String)
+        m_key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(subKey, True)
+        If m_key Is Nothing Then
+            m_key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(subKey, True)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A missing value gives defaultValue, which is then converted to Long.
+    ''' </summary>
+    Function getLong(ByRef name As String, Optional ByVal defaultValue As Long = 0) As Long
+        getLong = CLng(m_key.GetValue(name, defaultValue))
+    End Function
+
+    Function getString(ByRef name As String, Optional ByRef defaultValue As String = "") As String
+        getString = CStr(m_key.GetValue(name, defaultValue))
+    End Function
+
+    Sub saveString(ByRef name As String, ByRef value As String)
+        ' When neither hive had the key, the save does nothing.
+        If Not m_key Is Nothing Then
+            m_key.SetValue(name, value)
+        End If
+    End Sub
+
+    Sub saveLong(ByRef name As String, ByVal value As Long)
+        m_key.SetValue(name, value)
+    End Sub
+
+    Protected Overrides Sub Finalize()
+        MyBase.Finalize()
+    End Sub
+
+End Class
