@@ -39,7 +39,7 @@ Module modFunctions
             dbString = Replace(s, "'", "''")
         End If
     End Function
-    Public Function dbNumber(ByRef s As String, ByRef nullSubstitute As Integer) As String
+    Public Function dbNumber(ByRef s As String, Optional ByRef nullSubstitute As Integer = 0) As String
         If s = "" Then
             dbNumber = nullSubstitute.ToString
         Else

@@ -1,0 +1,5 @@
+Module modManagerGlobal
+
+    Public IfDb As DAO.Database 'Renlavik db
+
+End Module

@@ -1,0 +1,114 @@
+Imports System.Reflection
+Imports Microsoft.Win32
+
+' The parts keep their state in modules, shared fields and the registry: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What the tests share: a fresh database and registry key for each test, the modal dialogs the
+''' code opens answered as a user answers them, and events raised as a user raises them.
+''' </summary>
+Public Module TestSupport
+    Public Const KeyName As String = "Software\SelriRo\RenlaVik"
+
+    ''' <summary>A new temporary folder.</summary>
+    Public Function NewFolder() As String
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "renlavik-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+
+    ''' <summary>A copy of the database template that the build made, in a new folder.</summary>
+    Public Function NewDatabase() As String
+        Dim path As String = IO.Path.Combine(NewFolder(), "track2000.mdb")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "track2000.mdb"), path)
+        Return path
+    End Function
+
+    ''' <summary>Runs SQL on a database file and gives the first column of every row.</summary>
+    Public Function Query(ByVal database As String, ByVal sql As String) As List(Of Object)
+        Dim db As DAO.Database = New DAO.DBEngine().OpenDatabase(database)
+        Dim result As New List(Of Object)
+        Try
+            If sql.StartsWith("SELECT") Then
+                Dim rs As DAO.Recordset = db.OpenRecordset(sql)
+                While Not rs.EOF
+                    result.Add(rs.Fields(0).Value)
+                    rs.MoveNext()
+                End While
+            Else
+                db.Execute(sql)
+            End If
+        Finally
+            db.Close()
+        End Try
+        Return result
+    End Function
+
+    ''' <summary>Replaces the key with these names and values.</summary>
+    Public Sub SetKey(ByVal ParamArray namesAndValues() As String)
+        Registry.CurrentUser.DeleteSubKeyTree(KeyName, False)
+        Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(KeyName)
+            For i As Integer = 0 To namesAndValues.Length - 1 Step 2
+                key.SetValue(namesAndValues(i), namesAndValues(i + 1))
+            Next
+        End Using
+    End Sub
+
+    Public Function KeyValue(ByVal name As String) As String
+        Using key As RegistryKey = Registry.CurrentUser.OpenSubKey(KeyName)
+            Return CStr(key.GetValue(name, Nothing))
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Runs the action; each modal dialog that it opens is answered with the next answer, the
+    ''' caption of the button to click. Gives each dialog's message (or title). A dialog beyond
+    ''' the answers is recorded as "unexpected: " and closed.
+    ''' </summary>
+    Public Function Answering(ByVal action As Action, ByVal ParamArray answers() As String) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim pending As New Queue(Of String)(answers)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If f.Modal AndAlso f.Visible AndAlso f.Tag IsNot "answered" Then
+                        f.Tag = "answered"
+                        Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                        Dim message As String = If(text Is Nothing, f.Text, CStr(text.GetValue(f)))
+                        If pending.Count = 0 Then
+                            seen.Add("unexpected: " & message)
+                            f.Close()
+                        Else
+                            seen.Add(message)
+                            FindButton(f, pending.Dequeue()).PerformClick()
+                        End If
+                        Exit For
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Private Function FindButton(ByVal parent As Control, ByVal caption As String) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = caption Then Return CType(c, Button)
+            Dim inner As Button = FindButton(c, caption)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Raises a control's event (DoubleClick, Click, ...) as the user's action does.</summary>
+    Public Sub Raise(ByVal target As Control, ByVal eventName As String)
+        GetType(Control).GetMethod("On" & eventName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty})
+    End Sub
+End Module
