@@ -25,7 +25,11 @@ Namespace DAO
 
         Friend Sub New(ByVal path As String)
             m_conn = New SqliteConnection("Data Source=" & path)
-            m_conn.Open()
+            Try
+                m_conn.Open()
+            Catch ex As SqliteException
+                Throw New COMException(ex.Message)
+            End Try
         End Sub
 
         Public Sub Execute(ByVal Query As String, Optional ByVal Options As Object = Nothing)

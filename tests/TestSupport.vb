@@ -45,6 +45,11 @@ Public Module TestSupport
         Return result
     End Function
 
+    ''' <summary>Points the Outlook stand-in at new, empty stores, for the Outlook started next.</summary>
+    Public Sub NewStores()
+        Environment.SetEnvironmentVariable("OUTLOOK_STORES", NewFolder())
+    End Sub
+
     ''' <summary>Replaces the key with these names and values.</summary>
     Public Sub SetKey(ByVal ParamArray namesAndValues() As String)
         Registry.CurrentUser.DeleteSubKeyTree(KeyName, False)
@@ -62,13 +67,13 @@ Public Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Runs the action; each modal dialog that it opens is answered with the next answer, the
-    ''' caption of the button to click. Gives each dialog's message (or title). A dialog beyond
-    ''' the answers is recorded as "unexpected: " and closed.
+    ''' Runs the action; each modal dialog that it opens is answered with the next answer: the
+    ''' caption of the button to click, or what to do with the dialog. Gives each dialog's message
+    ''' (or title). A dialog beyond the answers is recorded as "unexpected: " and closed.
     ''' </summary>
-    Public Function Answering(ByVal action As Action, ByVal ParamArray answers() As String) As List(Of String)
+    Public Function Answering(ByVal action As Action, ByVal ParamArray answers() As Object) As List(Of String)
         Dim seen As New List(Of String)
-        Dim pending As New Queue(Of String)(answers)
+        Dim pending As New Queue(Of Object)(answers)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()
@@ -82,7 +87,17 @@ Public Module TestSupport
                             f.Close()
                         Else
                             seen.Add(message)
-                            FindButton(f, pending.Dequeue()).PerformClick()
+                            Dim answer As Object = pending.Dequeue()
+                            Dim dialog As Form = f
+                            ' Answered after the tick, so that a dialog which the answer opens is answered too.
+                            f.BeginInvoke(New MethodInvoker(
+                                Sub()
+                                    If TypeOf answer Is String Then
+                                        Find(Of Button)(dialog, CStr(answer)).PerformClick()
+                                    Else
+                                        CType(answer, Action(Of Form))(dialog)
+                                    End If
+                                End Sub))
                         End If
                         Exit For
                     End If
@@ -98,13 +113,23 @@ Public Module TestSupport
         Return seen
     End Function
 
-    Private Function FindButton(ByVal parent As Control, ByVal caption As String) As Button
+    '''<summary>The control of this type (and caption, when given) on a form.</summary>
+    Public Function Find(Of T As Control)(ByVal parent As Control, Optional ByVal caption As String = Nothing) As T
         For Each c As Control In parent.Controls
-            If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = caption Then Return CType(c, Button)
-            Dim inner As Button = FindButton(c, caption)
+            If TypeOf c Is T AndAlso (caption Is Nothing OrElse c.Text.Replace("&", "") = caption) Then Return CType(c, T)
+            Dim inner As T = Find(Of T)(c, caption)
             If inner IsNot Nothing Then Return inner
         Next
         Return Nothing
+    End Function
+
+    '''<summary>Answers the Outlook stand-in's folder picker with the folder of this path.</summary>
+    Public Function PickFolder(ByVal path As String) As Action(Of Form)
+        Return Sub(dialog)
+                   Dim list As ListBox = Find(Of ListBox)(dialog)
+                   list.SelectedItem = path
+                   Find(Of Button)(dialog, "OK").PerformClick()
+               End Sub
     End Function
 
     ''' <summary>Raises a control's event (DoubleClick, Click, ...) as the user's action does.</summary>

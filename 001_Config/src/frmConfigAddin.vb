@@ -55,7 +55,7 @@ Public Class frmConfigAddin
 
         'the key we're going to store everything in
         Dim config As clsRegKey
-        Dim strKey As String = "Software\Dynamic Solutions\RenlaVik"
+        Dim strKey As String = "Software\SelriRo\RenlaVik"
 
         'open setupdata table
         Dim strQuery As String = "SELECT * FROM setupdata" & _

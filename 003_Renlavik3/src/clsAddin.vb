@@ -97,7 +97,7 @@ Imports Redemption
                 contactIndices.Add(counter)
             Next
 
-            IfKey = New clsRegKey("Software\Dynamic Solutions\RenlaVik")
+            IfKey = New clsRegKey("Software\SelriRo\RenlaVik")
 
             ' SettingsRefresh resolves the folders and sets dBLoc, so it must run before the
             ' database is opened. When it returns False, the add-in stays loaded but has no
