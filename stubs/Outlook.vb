@@ -147,6 +147,12 @@ Namespace Outlook
             Next
         End Function
 
+        Public ReadOnly Property Folders() As Folders
+            Get
+                Return New Folders(Nothing, m_stores)
+            End Get
+        End Property
+
         Public Function GetDefaultFolder(ByVal FolderType As OlDefaultFolders) As MAPIFolder
             Return m_stores(0).Tree().First(Function(f) f.m_default = FolderType)
         End Function
@@ -243,7 +249,7 @@ Namespace Outlook
 
         Public ReadOnly Property Folders() As Folders
             Get
-                Return New Folders(Me)
+                Return New Folders(Me, m_folders)
             End Get
         End Property
 
@@ -292,12 +298,23 @@ Namespace Outlook
         End Function
     End Class
 
+    ''' <summary>A folder's subfolders, or the session's stores.</summary>
     Public Class Folders
         Private m_folder As MAPIFolder
+        Private m_list As List(Of MAPIFolder)
 
-        Friend Sub New(ByVal folder As MAPIFolder)
+        Friend Sub New(ByVal folder As MAPIFolder, ByVal list As List(Of MAPIFolder))
             m_folder = folder
+            m_list = list
         End Sub
+
+        ''' <summary>By position, counting from 1, or by name.</summary>
+        Default Public ReadOnly Property Item(ByVal Index As Object) As MAPIFolder
+            Get
+                If TypeOf Index Is String Then Return m_list.First(Function(f) String.Equals(f.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
+                Return m_list(CInt(Index) - 1)
+            End Get
+        End Property
 
         ''' <summary>Type is the default folder whose kind of items the new folder holds.</summary>
         Public Function Add(ByVal Name As String, Optional ByVal Type As Object = Nothing) As MAPIFolder

@@ -55,8 +55,6 @@ Imports Redemption
 
     Private Sub OnConnection(ByVal application As Object, ByVal connectMode As Extensibility.ext_ConnectMode, ByVal addInInst As Object, ByRef custom As System.Array) Implements Extensibility.IDTExtensibility2.OnConnection
 
-        Dim daoEngine As DAO.DBEngine = New DAO.DBEngineClass
-        Dim counter As Integer
         Dim exError As Exception
 
         Try
@@ -66,71 +64,80 @@ Imports Redemption
                 Exit Sub
             End If
 
-            ' Clipboard calls in CreateButtons need a single-threaded apartment, so this is set
-            ' before any button is built.
-            Thread.CurrentThread.ApartmentState = ApartmentState.STA
-            OlApp = CType(application, Outlook.Application)
-            OlExpl = CType(OlApp.ActiveExplorer, Outlook.ExplorerClass)
-
-            safeCurrentUser = New SafeCurrentUserClass
-
-            ' With no explorer window there is nowhere to put the toolbar, so everything is
-            ' released and the add-in does not load further.
-            If OlApp.ActiveExplorer Is Nothing Then
-                Cleanup()
-                Exit Sub
-            End If
-
-            OlNS = OlApp.GetNamespace("MAPI")
-            OlInspectors = OlApp.Inspectors
-
-            ' These collections are pools of free slot numbers 1 to 15 that index openTrackItems
-            ' and openContacts; slot 0 of those arrays is never used. Each tracked window takes
-            ' the first free number; when a pool is empty, further windows open untracked.
-            itemTrackIndices = New Collection
-            For counter = 1 To 15
-                itemTrackIndices.Add(counter)
-            Next
-
-            contactIndices = New Collection
-            For counter = 1 To 15
-                contactIndices.Add(counter)
-            Next
-
-            IfKey = New clsRegKey("Software\SelriRo\RenlaVik")
-
-            ' SettingsRefresh resolves the folders and sets dBLoc, so it must run before the
-            ' database is opened. When it returns False, the add-in stays loaded but has no
-            ' buttons, database or item events.
-            If Not SettingsRefresh() Then Exit Sub
-
-            IfDb = daoEngine.OpenDatabase(dBLoc, Type.Missing, Type.Missing, Type.Missing)
-            ' The icons must exist before CreateButtons, because PasteFace takes each button image
-            ' from the clipboard.
-            IfIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picRenlavik.Image))
-            WordIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picWord.Image))
-            HelpIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picHelp.Image))
-            OptionsIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picOptions.Image))
-            TrackIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picTrackView.Image))
-            ' TrackView must exist before the item events below are hooked, because their
-            ' ItemRemove handlers call it.
-            TrackView = New frmTrackView
-
-            CreateButtons()
-            ' FillCompanies needs both the combo box made by CreateButtons and the open database.
-            FillCompanies()
-
-            ' The Items collections are held in WithEvents fields; the ItemAdd, ItemChange and
-            ' ItemRemove handlers only fire while these references are held.
-            OlSentItems = OlSentFolder.Items
-            OlAppItems = OlCalendarFolder.Items
-            OlTaskItems = OlTaskFolder.Items
-            copiedItem = False
-            OfButBarHelp.Enabled = False
+            Connect(application)
         Catch exError
             MsgBox(exError.ToString)
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' What OnConnection does once the expiry check has passed: hooks the add-in into the host.
+    ''' </summary>
+    Friend Shared Sub Connect(ByVal application As Object)
+        Dim daoEngine As DAO.DBEngine = New DAO.DBEngineClass
+        Dim counter As Integer
+
+        ' Clipboard calls in CreateButtons need a single-threaded apartment; the host calls on
+        ' one already, and the apartment of a running thread can't be set.
+        OlApp = CType(application, Outlook.Application)
+        OlExpl = CType(OlApp.ActiveExplorer, Outlook.ExplorerClass)
+
+        safeCurrentUser = New SafeCurrentUserClass
+
+        ' With no explorer window there is nowhere to put the toolbar, so everything is
+        ' released and the add-in does not load further.
+        If OlApp.ActiveExplorer Is Nothing Then
+            Cleanup()
+            Exit Sub
+        End If
+
+        OlNS = OlApp.GetNamespace("MAPI")
+        OlInspectors = OlApp.Inspectors
+
+        ' These collections are pools of free slot numbers 1 to 15 that index openTrackItems
+        ' and openContacts; slot 0 of those arrays is never used. Each tracked window takes
+        ' the first free number; when a pool is empty, further windows open untracked.
+        itemTrackIndices = New Collection
+        For counter = 1 To 15
+            itemTrackIndices.Add(counter)
+        Next
+
+        contactIndices = New Collection
+        For counter = 1 To 15
+            contactIndices.Add(counter)
+        Next
+
+        IfKey = New clsRegKey("Software\SelriRo\RenlaVik")
+
+        ' SettingsRefresh resolves the folders and sets dBLoc, so it must run before the
+        ' database is opened. When it returns False, the add-in stays loaded but has no
+        ' buttons, database or item events.
+        If Not SettingsRefresh() Then Exit Sub
+
+        IfDb = daoEngine.OpenDatabase(dBLoc, Type.Missing, Type.Missing, Type.Missing)
+        ' The icons must exist before CreateButtons, because PasteFace takes each button image
+        ' from the clipboard.
+        IfIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picRenlavik.Image))
+        WordIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picWord.Image))
+        HelpIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picHelp.Image))
+        OptionsIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picOptions.Image))
+        TrackIcon16Data = New DataObject(DataFormats.Bitmap, makeAddInImage(aboutForm.picTrackView.Image))
+        ' TrackView must exist before the item events below are hooked, because their
+        ' ItemRemove handlers call it.
+        TrackView = New frmTrackView
+
+        CreateButtons()
+        ' FillCompanies needs both the combo box made by CreateButtons and the open database.
+        FillCompanies()
+
+        ' The Items collections are held in WithEvents fields; the ItemAdd, ItemChange and
+        ' ItemRemove handlers only fire while these references are held.
+        OlSentItems = OlSentFolder.Items
+        OlAppItems = OlCalendarFolder.Items
+        OlTaskItems = OlTaskFolder.Items
+        copiedItem = False
+        OfButBarHelp.Enabled = False
     End Sub
 
     Friend Shared Function SettingsRefresh() As Boolean
@@ -377,6 +384,8 @@ Imports Redemption
         Dim counter As Short
 
         Try
+            ' Before the add-in connected (an expired beta) there is nothing to release.
+            If OlApp Is Nothing Then Exit Try
 
             For Each Item In OlApp.COMAddIns
                 DisposeObject(Item)
@@ -625,7 +634,7 @@ NoLuck:
     ''' </summary>
     Friend Shared Sub DisposeObject(ByVal obj As Object)
         Try
-            If obj Is Nothing Then Return
+            If obj Is Nothing OrElse Not System.Runtime.InteropServices.Marshal.IsComObject(obj) Then Return
             While (System.Runtime.InteropServices.Marshal.ReleaseComObject(obj) > 0)
             End While
         Catch exError As SystemException

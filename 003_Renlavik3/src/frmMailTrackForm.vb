@@ -179,7 +179,7 @@ Public Class frmMailTrackForm
         ' already been sent.
         If m_mailType = enmMailType.mtNew Then
             'close new message in Outlook
-            OlApp.ActiveInspector.Close(OlInspectorClose.olDiscard)
+            clsAddin.OlApp.ActiveInspector.Close(OlInspectorClose.olDiscard)
         End If
 
         'dispose of unneeded object

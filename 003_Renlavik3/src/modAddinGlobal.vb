@@ -1,7 +1,7 @@
 Imports DAO
 Imports Redemption
 
-Module modAddinGlobal
+Public Module modAddinGlobal
 
     'Folder variables
     Public OlInboxFolder As Outlook.MAPIFolder
