@@ -446,7 +446,7 @@ Namespace Outlook
             For Each v As KeyValuePair(Of String, Object) In values
                 If v.Key = "Links" Then
                     m_links.m_ids = CStr(v.Value).Split({";"c}, StringSplitOptions.RemoveEmptyEntries).ToList()
-                ElseIf Me.GetType().GetProperty(v.Key) IsNot Nothing Then
+                ElseIf Me.GetType().GetProperty(v.Key).GetSetMethod() IsNot Nothing Then
                     Me.GetType().GetProperty(v.Key).SetValue(Me, v.Value, Nothing)
                 End If
             Next
@@ -585,8 +585,9 @@ Namespace Outlook
 
         ''' <summary>The mail goes into the default Sent Items, sent by the user now.</summary>
         Public Sub Send()
+            Dim time As Date = Now
             SenderName = Environment.UserName
-            SentOn = Now
+            SentOn = time.AddTicks(-(time.Ticks Mod TimeSpan.TicksPerSecond))
             Move(Session.GetDefaultFolder(OlDefaultFolders.olFolderSentMail))
         End Sub
     End Class

@@ -42,6 +42,37 @@ Public Class AddinWorld
         Query(Database, "INSERT INTO company (name) VALUES ('" & name & "')")
     End Sub
 
+    ''' <summary>A mail received in the Inbox, to the user.</summary>
+    Public Function Deliver(ByVal subject As String, ByVal sender As String, ByVal received As Date) As Outlook.MailItem
+        Dim mail As Outlook.MailItem = CType(Folder(Outlook.OlDefaultFolders.olFolderInbox).Items.Add(), Outlook.MailItem)
+        mail.Subject = subject
+        mail.SenderName = sender
+        mail.ReceivedTime = received
+        mail.Recipients.Add(Environment.UserName)
+        mail.Save()
+        Return mail
+    End Function
+
+    ''' <summary>A saved item of the folder's kind, with a subject.</summary>
+    Public Function NewItem(ByVal folder As Outlook.MAPIFolder, ByVal subject As String) As Object
+        Dim item As Outlook.OutlookItem = CType(folder.Items.Add(), Outlook.OutlookItem)
+        item.Subject = subject
+        item.Save()
+        Return item
+    End Function
+
+    ''' <summary>Opens the item in its window, as a double-click does.</summary>
+    Public Function Open(ByVal item As Object) As Outlook.Inspector
+        CType(item, Outlook.OutlookItem).Display()
+        Return OlApp.ActiveInspector
+    End Function
+
+    ''' <summary>The first button on a window's Renlavik bar, or Nothing without the bar.</summary>
+    Public Function WindowButton(ByVal window As Outlook.Inspector, Optional ByVal index As Integer = 1) As Office.CommandBarButton
+        If window.CommandBars("Renlavik") Is Nothing Then Return Nothing
+        Return CType(window.CommandBars("Renlavik").Controls(index), Office.CommandBarButton)
+    End Function
+
     Public Function Toolbar() As Office.CommandBar
         Return Explorer.CommandBars("Renlavik")
     End Function

@@ -25,15 +25,22 @@ Public Module TestSupport
         Return path
     End Function
 
-    ''' <summary>Runs SQL on a database file and gives the first column of every row.</summary>
-    Public Function Query(ByVal database As String, ByVal sql As String) As List(Of Object)
+    ''' <summary>Runs SQL on a database file and gives every row.</summary>
+    Public Function Rows(ByVal database As String, ByVal sql As String) As List(Of Object())
         Dim db As DAO.Database = New DAO.DBEngine().OpenDatabase(database)
-        Dim result As New List(Of Object)
+        Dim result As New List(Of Object())
         Try
             If sql.StartsWith("SELECT") Then
                 Dim rs As DAO.Recordset = db.OpenRecordset(sql)
                 While Not rs.EOF
-                    result.Add(rs.Fields(0).Value)
+                    Dim row As New List(Of Object)
+                    Try
+                        While True
+                            row.Add(rs.Fields(row.Count).Value)
+                        End While
+                    Catch ex As IndexOutOfRangeException
+                    End Try
+                    result.Add(row.ToArray())
                     rs.MoveNext()
                 End While
             Else
@@ -43,6 +50,16 @@ Public Module TestSupport
             db.Close()
         End Try
         Return result
+    End Function
+
+    ''' <summary>Runs SQL on a database file and gives the first column of every row.</summary>
+    Public Function Query(ByVal database As String, ByVal sql As String) As List(Of Object)
+        Return Rows(database, sql).Select(Function(r) If(r.Length = 0, Nothing, r(0))).ToList()
+    End Function
+
+    ''' <summary>The form of this kind that opened last.</summary>
+    Public Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().LastOrDefault()
     End Function
 
     ''' <summary>Points the Outlook stand-in at new, empty stores, for the Outlook started next.</summary>

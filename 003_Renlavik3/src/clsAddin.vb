@@ -495,7 +495,7 @@ Imports Redemption
         Dim tmpRecordset As DAO.Recordset
 
         On Error GoTo NoLuck
-        If TypeName(Item) = "MailItem" Then
+        If TypeName(Item) = "MailItemClass" Then
             tmpsentmail = CType(Item, Outlook.MailItem)
             If tmpsentmail.Mileage <> "" Then
                 tmpRecordset = IfDb.OpenRecordset("SELECT entryid FROM email WHERE mail_id = " & CLng(tmpsentmail.Mileage))
@@ -531,7 +531,7 @@ NoLuck:
         Dim tmpRecordset As DAO.Recordset
 
         On Error GoTo NoLuck
-        If TypeName(Item) = "AppointmentItem" Then
+        If TypeName(Item) = "AppointmentItemClass" Then
             tmpChangeItem = CType(Item, Outlook.AppointmentItem)
             tmpRecordset = IfDb.OpenRecordset("SELECT entryid FROM appointment WHERE orig_entryid = '" & Replace(tmpChangeItem.EntryID, "'", "''") & "'")
 
@@ -564,7 +564,7 @@ NoLuck:
         Dim tmpRecordset As DAO.Recordset
 
         On Error GoTo NoLuck
-        If TypeName(Item) = "TaskItem" Then
+        If TypeName(Item) = "TaskItemClass" Then
             tmpChangeItem = CType(Item, Outlook.TaskItem)
             tmpRecordset = IfDb.OpenRecordset("SELECT entryid FROM task WHERE orig_entryid = '" & Replace(tmpChangeItem.EntryID, "'", "''") & "'")
             If RecordCount(tmpRecordset) > 0 Then

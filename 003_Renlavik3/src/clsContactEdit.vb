@@ -277,6 +277,8 @@ Public Class clsContactEdit
 
         End If
 
+        ' The window's slot is free again for the next contact window.
+        contactIndices.Add(m_index)
         Me.Finalize()
 
     End Sub

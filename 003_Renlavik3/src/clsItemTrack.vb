@@ -51,7 +51,7 @@ Public Class clsItemTrack
     End Property
 
     Public Sub hideForm()
-        m_trackform.Hide()
+        If Not m_trackForm Is Nothing AndAlso m_trackForm.FormOpen Then m_trackForm.Hide()
     End Sub
 
     Protected Sub hideInactive()
@@ -112,6 +112,8 @@ Public Class clsItemTrack
             m_trackFOrm = Nothing
         End If
 
+        ' The window's slot is free again for the next tracked window.
+        itemTrackIndices.Add(m_index)
         Me.Finalize()
 
     End Sub

@@ -27,6 +27,25 @@ Partial Public Class frmAppTrackForm
         End Set
     End Property
 
+    ''' <summary>
+    ''' Fills the appointment's subject and creator, the companies and projects, and the linked
+    ''' contact with its company; marks the form open and shows it.
+    ''' </summary>
+    Public Overrides Sub Init()
+        txtSubject.Text = CType(m_safeApp.Item, Outlook.AppointmentItem).Subject
+        txtCreator.Text = CType(m_safeApp.Item, Outlook.AppointmentItem).Organizer
+        FillCompanies()
+        FillProjects()
+        ChooseFromMileage(CType(m_safeApp.Item, Outlook.AppointmentItem).Mileage)
+        If Not m_linkItem Is Nothing Then
+            txtContact.Text = m_linkItem.FullName
+            cmbCompany.Text = m_linkItem.CompanyName
+        End If
+        m_formOpen = True
+        MakeTopWindow()
+        Me.Show()
+    End Sub
+
     Protected Overrides Sub Track(Optional ByVal projectId As Integer = -1, Optional ByVal compId As Integer = -1)
         Dim sSql As String
         Dim endDateTime As Date

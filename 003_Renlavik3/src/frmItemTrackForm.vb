@@ -38,6 +38,22 @@ Public Class frmItemTrackForm
 		Next 
 	End Sub
 	
+	''' <summary>
+	''' Trackview gives a new item the Mileage "projectId-companyId": the form then starts with
+	''' that company and project chosen. Any other Mileage chooses nothing.
+	''' </summary>
+	Protected Sub ChooseFromMileage(ByVal mileage As String)
+		Dim ids() As String = Split(mileage, "-")
+		Dim name As Object
+		If UBound(ids) <> 1 Then Exit Sub
+		For Each name In cmbCompany.Items
+			If CStr(m_compIds.Item(name)) = ids(1) Then cmbCompany.SelectedItem = name
+		Next
+		For Each name In cmbProject.Items
+			If CStr(m_projIds.Item(name)) = ids(0) Then cmbProject.SelectedItem = name
+		Next
+	End Sub
+
 	Protected Sub FillProjects()
 		Dim projs As DAO.Recordset
 		projs = IfDb.OpenRecordset("SELECT proj_id, name, completed FROM project")
@@ -113,7 +129,7 @@ Public Class frmItemTrackForm
 				If col = -1 Then
 					CheckProject = "0"
 				Else
-					CheckProject = m_projIds.Item(col + 1)
+					CheckProject = m_projIds.Item(cmbProject.Items(col))
 				End If
 			Else
 				' "0" stands for no project.

@@ -42,6 +42,32 @@ Public Class frmMailTrackForm
 
     End Sub
 
+    ''' <summary>
+    ''' Fills the mail's subject, sender and recipients, the companies and projects, marks the
+    ''' form open and shows it. A new mail has no sender yet: it is the user.
+    ''' </summary>
+    Public Overrides Sub Init()
+        Dim recipients As New List(Of String)
+        Dim i As Integer
+
+        txtSubject.Text = CType(m_safeMail.Item, MailItem).Subject
+        If m_mailType = enmMailType.mtNew Then
+            txtFrom.Text = safeCurrentUser.Name
+        Else
+            txtFrom.Text = m_safeMail.SenderName
+        End If
+        For i = 0 To m_safeMail.Recipients.Count - 1
+            recipients.Add(m_safeMail.Recipients.Item(i).Name)
+        Next
+        txtTo.Text = String.Join("; ", recipients)
+        FillCompanies()
+        FillProjects()
+        ChooseFromMileage(CType(m_safeMail.Item, MailItem).Mileage)
+        m_formOpen = True
+        MakeTopWindow()
+        Me.Show()
+    End Sub
+
 #Region " Event Procedures "
     ''' <summary>
     ''' Inserts one email row, files a copy in the public folder, and for a new mail stamps, sends

@@ -15,6 +15,25 @@ Partial Public Class frmTaskTrackForm
     End Property
 
 
+    ''' <summary>
+    ''' Fills the task's subject and owner, the companies and projects, and the linked contact
+    ''' with its company; marks the form open and shows it.
+    ''' </summary>
+    Public Overrides Sub Init()
+        txtSubject.Text = CType(m_safeTask.Item, Outlook.TaskItem).Subject
+        txtOwner.Text = m_safeTask.Owner
+        FillCompanies()
+        FillProjects()
+        ChooseFromMileage(CType(m_safeTask.Item, Outlook.TaskItem).Mileage)
+        If Not m_linkItem Is Nothing Then
+            txtContact.Text = m_linkItem.FullName
+            cmbCompany.Text = m_linkItem.CompanyName
+        End If
+        m_formOpen = True
+        MakeTopWindow()
+        Me.Show()
+    End Sub
+
     Protected Overrides Sub Track(Optional ByVal projectId As Integer = -1, Optional ByVal compId As Integer = -1)
         Dim strSQL As String
         Dim strProjId As String
