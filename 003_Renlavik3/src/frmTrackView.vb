@@ -526,7 +526,7 @@ err:
 
     Private Sub deleteDoc()
         If MsgBox("Are you sure you want to delete the tracking data for this document?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Renlavik") = MsgBoxResult.Yes Then
-            ifdb.Execute("DELETE * FROM doc WHERE doc_id = " & _
+            ifdb.Execute("DELETE * FROM document WHERE doc_id = " & _
                                      lvwTracks.SelectedItems(0).Tag.Item("doc_id"))
         End If
 
