@@ -12,6 +12,7 @@ here=$(cd "$(dirname "$0")" && pwd)
 mkdir -p "${dir}data" "${dir}doc"
 rm -f "${dir}data/track2000.mdb"
 sqlite3 "${dir}data/track2000.mdb" < "$here/data/track2000.sql"
+cp "$here/doc/Renlavik.chm" "${dir}doc/"
 key="$HOME/.mono/registry/CurrentUser/software/selriro/renlavik"
 mkdir -p "$key"
 value() { [ -z "$2" ] || printf '  <value name="%s" type="string">%s</value>\n' "$1" "$2"; }

@@ -25,6 +25,15 @@ Public Module TestSupport
         Return path
     End Function
 
+    ''' <summary>A file of the repository, by its path from the repository's top.</summary>
+    Public Function RepositoryFile(ByVal path As String) As String
+        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not IO.File.Exists(IO.Path.Combine(dir.FullName, path))
+            dir = dir.Parent
+        End While
+        Return IO.Path.Combine(dir.FullName, path)
+    End Function
+
     ''' <summary>Runs SQL on a database file and gives every row.</summary>
     Public Function Rows(ByVal database As String, ByVal sql As String) As List(Of Object())
         Dim db As DAO.Database = New DAO.DBEngine().OpenDatabase(database)

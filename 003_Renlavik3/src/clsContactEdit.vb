@@ -277,8 +277,10 @@ Public Class clsContactEdit
 
         End If
 
-        ' The window's slot is free again for the next contact window.
+        ' The window's slot is free again for the next contact window, and the contact's later
+        ' windows get wrappers of their own.
         contactIndices.Add(m_index)
+        m_OlContactItem = Nothing
         Me.Finalize()
 
     End Sub
