@@ -26,17 +26,6 @@ Public Class ContactOptionsTests
         Return Enumerable.Range(1, clsAddin.OfCmbBarCompany.ListCount).Select(Function(i) clsAddin.OfCmbBarCompany.List(i)).ToArray()
     End Function
 
-    Private Function StandInRun(ByVal action As Action) As String
-        Dim log As String = NewFolder() & "/shell.log"
-        Environment.SetEnvironmentVariable("SHELL_STANDIN_LOG", log)
-        action()
-        For i As Integer = 1 To 100
-            If IO.File.Exists(log) Then Return IO.File.ReadAllText(log).Trim()
-            Threading.Thread.Sleep(50)
-        Next
-        Return Nothing
-    End Function
-
     <Fact>
     Public Sub ContactWindowGetsTrackviewAndWordAndANewContactIsReplacedByACopy()
         m_world.AddCompany("Acme")

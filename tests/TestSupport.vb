@@ -158,6 +158,18 @@ Public Module TestSupport
                End Sub
     End Function
 
+    ''' <summary>Runs the action and gives what the shell stand-in that it starts wrote (stubs/shell).</summary>
+    Public Function StandInRun(ByVal action As Action) As String
+        Dim log As String = NewFolder() & "/shell.log"
+        Environment.SetEnvironmentVariable("SHELL_STANDIN_LOG", log)
+        action()
+        For i As Integer = 1 To 100
+            If IO.File.Exists(log) Then Return IO.File.ReadAllText(log).Trim()
+            Threading.Thread.Sleep(50)
+        Next
+        Return Nothing
+    End Function
+
     ''' <summary>Raises a control's event (DoubleClick, Click, ...) as the user's action does.</summary>
     Public Sub Raise(ByVal target As Control, ByVal eventName As String)
         GetType(Control).GetMethod("On" & eventName, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {EventArgs.Empty})

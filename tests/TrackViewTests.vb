@@ -40,17 +40,6 @@ Public Class TrackViewTests
         view.lvwTracks.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = name).Selected = True
     End Sub
 
-    Private Function StandInRun(ByVal action As Action) As String
-        Dim log As String = NewFolder() & "/shell.log"
-        Environment.SetEnvironmentVariable("SHELL_STANDIN_LOG", log)
-        action()
-        For i As Integer = 1 To 100
-            If IO.File.Exists(log) Then Return IO.File.ReadAllText(log).Trim()
-            Threading.Thread.Sleep(50)
-        Next
-        Return Nothing
-    End Function
-
     <Fact>
     Public Sub OpenListsEveryTrackedItemOfTheCompany()
         Dim view As frmTrackView = Open()
