@@ -147,10 +147,11 @@ Namespace Microsoft.Office.Core
         ''' </summary>
         Public Sub PasteFace()
             Picture = CType(Clipboard.GetDataObject().GetData(DataFormats.Bitmap), Image)
+            If Picture IsNot Nothing Then Return
             Dim flags As System.Reflection.BindingFlags = System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Static Or System.Reflection.BindingFlags.Instance
             Dim x11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
             Dim store As Object = If(x11 Is Nothing, Nothing, x11.GetField("Clipboard", flags).GetValue(Nothing))
-            If Picture Is Nothing AndAlso store IsNot Nothing Then Picture = CType(store.GetType().GetMethod("GetImage", flags).Invoke(store, Nothing), Image)
+            If store IsNot Nothing Then Picture = CType(store.GetType().GetMethod("GetImage", flags).Invoke(store, Nothing), Image)
         End Sub
     End Class
 
