@@ -45,6 +45,7 @@ Public Class AddinTests
         SetKey("Database", world.Database, "PublicMail", world.PublicMail.EntryID, "PublicCalendar", world.PublicCalendar.EntryID)
         clsAddin.Connect(world.OlApp)
         Assert.Null(world.Toolbar())
+        Assert.Empty(Answering(AddressOf world.Explorer.Close))
     End Sub
 
     <Fact>

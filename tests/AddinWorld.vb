@@ -31,6 +31,7 @@ Public Class AddinWorld
         clsAddin.aboutForm = New frmAbout
         clsAddin.warningForm = New frmPublicWarning
         clsAddin.wordForm = New frmWordWarning
+        TrackView = Nothing
         If connect Then clsAddin.Connect(OlApp)
     End Sub
 

@@ -81,6 +81,13 @@ Public Class TrackViewTests
         Query(m_world.Database, "INSERT INTO notitie (comp_id, creator, note_text, note_date) VALUES (1, 'Eve', 'Later', #3/10/2026#)")
         view.mniRefresh.PerformClick()
         Assert.Equal("Later", Names(view).Last())
+
+        ' Trackview opened again while filtered starts unfiltered.
+        view.mniFilter.PerformClick()
+        Assert.Equal({"Contract"}, Names(view))
+        Open()
+        Assert.Equal(8, Names(view).Length)
+        Assert.False(view.chkFilter.Checked)
     End Sub
 
     <Fact>
@@ -158,7 +165,21 @@ Public Class TrackViewTests
 
     <Fact>
     Public Sub OpeningARowOpensItsItemOrItsDocument()
+        ' After rows whose original is found come rows whose original is gone; those open their public copy.
+        Dim db As String = m_world.Database
+        Dim ownTask As Outlook.OutlookItem = CType(m_world.NewItem(m_world.Folder(olFolderTasks), "Plan"), Outlook.OutlookItem)
+        Query(db, "INSERT INTO task (comp_id, subject, owner, contact, start_date, due_date, entryid, orig_entryid) VALUES (1, 'Plan', 'Somebody', 'Dora', #3/2/2026#, #3/3/2026#, 'p', '" & ownTask.EntryID & "')")
+        Dim copies As Outlook.OutlookItem() = {CType(m_world.NewItem(m_world.PublicCalendar, "Review(copy)"), Outlook.OutlookItem), CType(m_world.NewItem(m_world.PublicTasks, "Ring(copy)"), Outlook.OutlookItem)}
+        Query(db, "INSERT INTO appointment (comp_id, subject, creator, contact, start_date, end_date, entryid, orig_entryid) VALUES (1, 'Review', 'Somebody', 'Carl', #3/6/2026#, #3/6/2026#, '" & copies(0).EntryID & "', 'gone')")
+        Query(db, "INSERT INTO task (comp_id, subject, owner, contact, start_date, due_date, entryid, orig_entryid) VALUES (1, 'Ring', 'Somebody', 'Dora', #3/2/2026#, #3/3/2026#, '" & copies(1).EntryID & "', 'gone')")
         Dim view As frmTrackView = Open()
+        Choose(view, "Review")
+        Raise(view.lvwTracks, "DoubleClick")
+        Assert.Same(copies(0), m_world.OlApp.ActiveInspector.CurrentItem)
+        Choose(view, "Ring")
+        Raise(view.lvwTracks, "DoubleClick")
+        Assert.Same(copies(1), m_world.OlApp.ActiveInspector.CurrentItem)
+
         Choose(view, "Offer")
         Raise(view.lvwTracks, "DoubleClick")
         Assert.Same(m_mailCopy, m_world.OlApp.ActiveInspector.CurrentItem)

@@ -420,8 +420,10 @@ Imports Redemption
                 optionsForm.Dispose()
                 optionsForm = Nothing
             End If
-            TrackView.Dispose()
-            TrackView = Nothing
+            If Not TrackView Is Nothing Then
+                TrackView.Dispose()
+                TrackView = Nothing
+            End If
 
             DisposeObject(OlNS)
             DisposeObject(OlInboxFolder)

@@ -147,10 +147,10 @@ Public Class frmTrackView
             lvwItem.ImageIndex = 2
             lvwSubItem = lvwItem.SubItems.Add(rst.Fields(0).Value)
             On Error Resume Next
-            ' The same statement also runs for each later row. An orig_entryid found in the
-            ' calendar store becomes the row's entryid and sets createditem True. Otherwise the
-            ' stored entryid is kept and createditem is False. The double-click handler uses that
-            ' flag to choose which store to search.
+            ' An orig_entryid found in the calendar store becomes the row's entryid and sets
+            ' createditem True. Otherwise the stored entryid is kept and createditem is False.
+            ' The double-click handler uses that flag to choose which store to search.
+            appItem = Nothing
             appItem = clsAddin.OlNS.GetItemFromID(rst.Fields(5).Value, OlCalendarFolder.StoreID)
             If appItem Is Nothing Then
                 col.Add(rst.Fields(3).Value, "entryid")
@@ -207,6 +207,7 @@ Public Class frmTrackView
             On Error Resume Next
             ' Same rule as for appointments: createditem tells the double-click handler whether
             ' entryid belongs to the task folder store or the public task folder store.
+            taskItem = Nothing
             taskItem = clsAddin.OlNS.GetItemFromID(rst.Fields(5).Value, OlTaskFolder.StoreID)
             If taskItem Is Nothing Then
                 col.Add(rst.Fields(3).Value, "entryid")
@@ -545,6 +546,8 @@ err:
         Dim i As Integer
 
         m_filter = -1
+        mniFilter.Checked = False
+        chkFilter.Checked = False
 
         If entryId <> "" Then
             m_thisContact = New SafeContactItemClass
