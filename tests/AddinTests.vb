@@ -69,11 +69,8 @@ Public Class AddinTests
         Dim contacts As Outlook.MAPIFolder = world.Folder(olFolderContacts)
         Dim company As Office.CommandBarComboBox = clsAddin.OfCmbBarCompany
         Dim trackview As Office.CommandBarButton = clsAddin.OfButBarTrackView
-        For Each name As String In {"Acme", "Bolt"}
-            Dim contact As Outlook.ContactItem = CType(contacts.Items.Add(), Outlook.ContactItem)
-            contact.CompanyName = name
-            contact.Save()
-        Next
+        world.NewContact("", "Acme")
+        world.NewContact("", "Bolt")
         world.Explorer.CurrentFolder = contacts
         Assert.False(trackview.Enabled)
         world.Explorer.AddToSelection(contacts.Items(1))

@@ -43,6 +43,14 @@ Public Class AddinWorld
         Query(Database, "INSERT INTO company (name) VALUES ('" & name & "')")
     End Sub
 
+    Public Function NewContact(ByVal fullName As String, ByVal company As String) As Outlook.ContactItem
+        Dim contact As Outlook.ContactItem = CType(Folder(Outlook.OlDefaultFolders.olFolderContacts).Items.Add(), Outlook.ContactItem)
+        contact.FullName = fullName
+        contact.CompanyName = company
+        contact.Save()
+        Return contact
+    End Function
+
     ''' <summary>A mail received in the Inbox, to the user.</summary>
     Public Function Deliver(ByVal subject As String, ByVal sender As String, ByVal received As Date) As Outlook.MailItem
         Dim mail As Outlook.MailItem = CType(Folder(Outlook.OlDefaultFolders.olFolderInbox).Items.Add(), Outlook.MailItem)

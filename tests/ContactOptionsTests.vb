@@ -6,14 +6,6 @@ Imports Outlook.OlInspectorClose
 Public Class ContactOptionsTests
     Private ReadOnly m_world As New AddinWorld()
 
-    Private Function NewContact(ByVal company As String) As Outlook.ContactItem
-        Dim contact As Outlook.ContactItem = CType(m_world.Folder(olFolderContacts).Items.Add(), Outlook.ContactItem)
-        contact.FullName = "Carl " & company
-        contact.CompanyName = company
-        contact.Save()
-        Return contact
-    End Function
-
     ''' <summary>Opens the contact, gives it another company name, saves it and closes its window.</summary>
     Private Function Rename(ByVal contact As Outlook.ContactItem, ByVal company As String, ByVal ParamArray answers() As Object) As List(Of String)
         Dim window As Outlook.Inspector = m_world.Open(contact)
@@ -29,7 +21,7 @@ Public Class ContactOptionsTests
     <Fact>
     Public Sub ContactWindowGetsTrackviewAndWordAndANewContactIsReplacedByACopy()
         m_world.AddCompany("Acme")
-        Dim window As Outlook.Inspector = m_world.Open(NewContact("Acme"))
+        Dim window As Outlook.Inspector = m_world.Open(m_world.NewContact("Carl Acme", "Acme"))
         clsAddin.OfCmbBarCompany.Text = "Acme"
         m_world.WindowButton(window, 1).Execute()
         Assert.True(TrackView.Visible)
@@ -37,7 +29,7 @@ Public Class ContactOptionsTests
         Assert.StartsWith("Renlavik detected that you haven't yet specified a directory for your templates.", Answering(AddressOf word.Execute, "OK").Single())
         Dim templates As String = NewFolder()
         IfKey.saveString("Templates", templates)
-        m_world.Open(NewContact("Acme"))
+        m_world.Open(m_world.NewContact("Carl Acme", "Acme"))
         Assert.Equal("explorer.exe " & templates, StandInRun(AddressOf m_world.WindowButton(m_world.OlApp.ActiveInspector, 2).Execute))
 
         Dim fresh As Outlook.ContactItem = CType(m_world.Folder(olFolderContacts).Items.Add(), Outlook.ContactItem)
@@ -54,11 +46,11 @@ Public Class ContactOptionsTests
 
     <Fact>
     Public Sub UnknownCompanyNameIsAddedOrRenamesTheCompanyAndItsContacts()
-        Assert.Empty(Rename(NewContact(""), "Acme"))
+        Assert.Empty(Rename(m_world.NewContact("Carl ", ""), "Acme"))
         Assert.Equal({"Acme"}, Companies())
 
-        Dim colleague As Outlook.ContactItem = NewContact("Acme")
-        Dim contact As Outlook.ContactItem = NewContact("Acme")
+        Dim colleague As Outlook.ContactItem = m_world.NewContact("Carl Acme", "Acme")
+        Dim contact As Outlook.ContactItem = m_world.NewContact("Carl Acme", "Acme")
         Rename(contact, "Acme Ltd", "Cancel")
         Assert.Equal("Acme", contact.CompanyName)
         Assert.Equal(1, m_world.OlApp.Inspectors.Count)
@@ -78,8 +70,8 @@ Public Class ContactOptionsTests
         m_world.AddCompany("Acme")
         m_world.AddCompany("Bolt")
         Query(m_world.Database, "INSERT INTO notitie (comp_id, creator, note_text) VALUES (1, 'me', 'about Acme')")
-        Dim colleague As Outlook.ContactItem = NewContact("Acme")
-        Dim contact As Outlook.ContactItem = NewContact("Acme")
+        Dim colleague As Outlook.ContactItem = m_world.NewContact("Carl Acme", "Acme")
+        Dim contact As Outlook.ContactItem = m_world.NewContact("Carl Acme", "Acme")
         Assert.StartsWith("Would you like to merge 'Acme' and 'Bolt'", Rename(contact, "Bolt", "Yes").Single())
         Assert.Equal({"Bolt"}, Companies())
         Assert.Equal({CObj(2)}, Query(m_world.Database, "SELECT comp_id FROM notitie"))
@@ -94,7 +86,7 @@ Public Class ContactOptionsTests
     <Fact>
     Public Sub UnsavedContactAsksToSaveFirst()
         m_world.AddCompany("Acme")
-        Dim contact As Outlook.ContactItem = NewContact("Acme")
+        Dim contact As Outlook.ContactItem = m_world.NewContact("Carl Acme", "Acme")
         Dim window As Outlook.Inspector = m_world.Open(contact)
         contact.FullName = "Carl Changed"
         Assert.Equal({"Do you want to save changes?"}, Answering(Sub() window.Close(olPromptForSave), "Cancel"))

@@ -120,9 +120,7 @@ Public Class TrackViewTests
 
     <Fact>
     Public Sub NewItemsFromAContactsTrackviewAreAddressedAndStartWithCompanyAndProject()
-        Dim contact As Outlook.ContactItem = CType(m_world.Folder(olFolderContacts).Items.Add(), Outlook.ContactItem)
-        contact.FullName = "Carl Client"
-        contact.CompanyName = "Acme"
+        Dim contact As Outlook.ContactItem = m_world.NewContact("Carl Client", "Acme")
         contact.Email1Address = "carl@acme.example"
         contact.Save()
         clsAddin.OfCmbBarCompany.Text = "Acme"

@@ -73,10 +73,7 @@ Public Class TrackingTests
 
     <Fact>
     Public Sub AppointmentWithALinkedContactIsTrackedAndFollowedWhenChanged()
-        Dim contact As Outlook.ContactItem = CType(m_world.Folder(olFolderContacts).Items.Add(), Outlook.ContactItem)
-        contact.FullName = "Carl Client"
-        contact.CompanyName = "Acme"
-        contact.Save()
+        Dim contact As Outlook.ContactItem = m_world.NewContact("Carl Client", "Acme")
         m_world.AddCompany("Acme")
         Dim meeting As Outlook.AppointmentItem = CType(m_world.Folder(olFolderCalendar).Items.Add(), Outlook.AppointmentItem)
         meeting.Subject = "Kick-off"
