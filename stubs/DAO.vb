@@ -58,10 +58,11 @@ Namespace DAO
                 Next
                 sql = sql.Substring(head.Length)
             End If
-            ' Only the text outside quoted literals is rewritten.
+            ' Only the text outside quoted literals is rewritten. Jet reads a #date# literal month
+            ' first, whatever the regional settings; it is kept as ISO text.
             Dim parts() As String = Regex.Split(sql, "('(?:[^']|'')*')")
             For i As Integer = 0 To parts.Length - 1 Step 2
-                Dim s As String = Regex.Replace(parts(i), "#([^#]*)#", "'$1'")
+                Dim s As String = Regex.Replace(parts(i), "#([^#]*)#", Function(m) "'" & Date.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture).ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "'")
                 s = Regex.Replace(s, "DELETE\s+\*\s+FROM", "DELETE FROM", RegexOptions.IgnoreCase)
                 s = Regex.Replace(s, "@@Identity", "last_insert_rowid()", RegexOptions.IgnoreCase)
                 For Each n As String In names

@@ -706,7 +706,7 @@ Namespace Outlook
         End Function
     End Class
 
-    ''' <summary>A mail's recipients; Item counts from 0, as the parts call it.</summary>
+    ''' <summary>A mail's recipients; Item counts from 1, as Outlook's collections do.</summary>
     Public Class Recipients
         Friend m_names As New List(Of String)
         Private m_items As New Dictionary(Of String, Recipient)
@@ -719,7 +719,7 @@ Namespace Outlook
 
         Default Public ReadOnly Property Item(ByVal Index As Object) As Recipient
             Get
-                Dim name As String = m_names(CInt(Index))
+                Dim name As String = m_names(CInt(Index) - 1)
                 If Not m_items.ContainsKey(name) Then m_items(name) = New Recipient(name)
                 Return m_items(name)
             End Get
@@ -727,7 +727,7 @@ Namespace Outlook
 
         Public Function Add(ByVal Name As String) As Recipient
             m_names.Add(Name)
-            Return Item(m_names.Count - 1)
+            Return Item(m_names.Count)
         End Function
     End Class
 

@@ -46,6 +46,12 @@ Public Class AddinTests
         clsAddin.Connect(world.OlApp)
         Assert.Null(world.Toolbar())
         Assert.Empty(Answering(AddressOf world.Explorer.Close))
+
+        ' Nor without the registry key.
+        Dim bare As New AddinWorld(False)
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(KeyName)
+        clsAddin.Connect(bare.OlApp)
+        Assert.Null(bare.Toolbar())
     End Sub
 
     <Fact>

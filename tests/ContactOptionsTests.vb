@@ -42,6 +42,14 @@ Public Class ContactOptionsTests
         Assert.NotSame(fresh, copy)
         Assert.Equal({"Nina New", "Acme", "555 0100", "nina@acme.example"}, {copy.FullName, copy.CompanyName, copy.BusinessTelephoneNumber, copy.Email1Address})
         Assert.DoesNotContain(fresh, Enumerable.Range(1, m_world.Folder(olFolderContacts).Items.Count).Select(Function(i) m_world.Folder(olFolderContacts).Items(i)))
+
+        ' A window that already carries a Renlavik bar before another bar gets one new bar.
+        AddHandler m_world.OlApp.Inspectors.NewInspector, Sub(w)
+                                                              w.CommandBars.Add("Renlavik")
+                                                              w.CommandBars.Add("Other")
+                                                          End Sub
+        Dim again As Outlook.Inspector = m_world.Open(m_world.NewContact("Dora Acme", "Acme"))
+        Assert.Equal({"Other", "Renlavik"}, Enumerable.Range(1, again.CommandBars.Count).Select(Function(i) again.CommandBars(i).Name))
     End Sub
 
     <Fact>
@@ -127,6 +135,18 @@ Public Class ContactOptionsTests
         Assert.False(options.Visible)
         Assert.Equal({moved, meetings.EntryID, options.txtTemplates.Text}, {IfKey.getString("Database"), IfKey.getString("Calendar"), IfKey.getString("Templates")})
         Assert.NotNull(m_world.WindowButton(m_world.Open(m_world.NewItem(meetings, "Demo"))))
+
+        ' Cancelled pickers keep their folders; OK after Apply closes the dialog.
+        clsAddin.OfButBarOptions.Execute()
+        options = clsAddin.optionsForm
+        Dim folders As Outlook.MAPIFolder() = {OlInboxFolder, OlSentFolder, OlContactsFolder, OlTaskFolder, OlCalendarFolder}
+        For Each pick As Button In {options.cmdSelectInbox, options.cmdSelectSent, options.cmdSelectContacts, options.cmdSelectTask, options.cmdSelectCalendar}
+            Answering(AddressOf pick.PerformClick, "Cancel")
+        Next
+        Assert.Equal(folders, {OlInboxFolder, OlSentFolder, OlContactsFolder, OlTaskFolder, OlCalendarFolder})
+        options.cmdApply.PerformClick()
+        options.cmdOk.PerformClick()
+        Assert.False(options.Visible)
     End Sub
 
     ''' <summary>

@@ -131,7 +131,7 @@ Public Class TrackViewTests
 
         view.mniNewMail.PerformClick()
         Dim mail As Outlook.MailItem = CType(m_world.OlApp.ActiveInspector.CurrentItem, Outlook.MailItem)
-        Assert.Equal({"carl@acme.example", "1-1"}, {mail.Recipients(0).Name, mail.Mileage})
+        Assert.Equal({"carl@acme.example", "1-1"}, {mail.Recipients(1).Name, mail.Mileage})
         m_world.WindowButton(m_world.OlApp.ActiveInspector).Execute()
         Dim mailForm As frmMailTrackForm = OpenForm(Of frmMailTrackForm)()
         Assert.Equal({"Acme", "Zeppelin"}, {mailForm.cmbCompany.Text, mailForm.cmbProject.Text})
@@ -149,6 +149,11 @@ Public Class TrackViewTests
         Assert.Equal({"Carl Client", "Acme", "Zeppelin"}, {taskForm.txtContact.Text, taskForm.cmbCompany.Text, taskForm.cmbProject.Text})
         taskForm.cmdOk.PerformClick()
         Assert.Equal({"Carl Client"}, Query(m_world.Database, "SELECT contact FROM task WHERE proj_id = 1"))
+
+        ' Opened again from the toolbar, Trackview is for no contact.
+        clsAddin.OfButBarTrackView.Execute()
+        view.mniNewMail.PerformClick()
+        Assert.Equal(0, CType(m_world.OlApp.ActiveInspector.CurrentItem, Outlook.MailItem).Recipients.Count)
     End Sub
 
     <Fact>
@@ -197,6 +202,8 @@ Public Class TrackViewTests
     <Fact>
     Public Sub DeleteAfterYesRemovesTheRowsAndThePublicCopy()
         Dim view As frmTrackView = Open()
+        view.mniRefresh.PerformClick()
+        Assert.False(view.mniDelete.Enabled)
         Choose(view, "Mine")
         Answering(AddressOf view.mniDelete.PerformClick, "No")
         Assert.Contains("Mine", Names(view))

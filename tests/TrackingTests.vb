@@ -18,6 +18,8 @@ Public Class TrackingTests
         Assert.True(track.Enabled)
         track.Execute()
         Dim form As frmMailTrackForm = OpenForm(Of frmMailTrackForm)()
+        window.Activate()
+        Assert.False(track.Enabled)
         Assert.Equal({"Offer", "Ann Buyer", Environment.UserName}, {form.txtSubject.Text, form.txtFrom.Text, form.txtTo.Text})
         Assert.Equal({"You must specify a company to track this item with."}, Answering(AddressOf form.cmdOk.PerformClick, "OK"))
         form.cmbCompany.Text = "Acme"
@@ -110,7 +112,10 @@ Public Class TrackingTests
         task.StartDate = #9/1/2026#
         task.DueDate = #9/3/2026#
         task.Save()
-        m_world.WindowButton(m_world.Open(task)).Execute()
+        Dim window As Outlook.Inspector = m_world.Open(task)
+        m_world.WindowButton(window).Execute()
+        window.Activate()
+        Assert.False(m_world.WindowButton(window).Enabled)
         Dim form As frmTaskTrackForm = OpenForm(Of frmTaskTrackForm)()
         Assert.Equal(Environment.UserName, form.txtOwner.Text)
         form.cmbCompany.Text = "Acme"

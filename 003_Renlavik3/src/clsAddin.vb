@@ -444,6 +444,7 @@ Imports Redemption
             DisposeObject(OlTaskItems)
 
             DisposeObject(OfButBarTrack)
+            DisposeObject(OfButBarTrackView)
             DisposeObject(OfButBarHelp)
             DisposeObject(OfButBarOptions)
             DisposeObject(OfCmbBarCompany)
@@ -512,7 +513,7 @@ Imports Redemption
                     'Delete original
                     CType(OlNS.GetItemFromID(CStr(tmpRecordset.Fields(0).Value), OlPublicMailFolder.StoreID), Outlook.MailItem).Delete()
                     'Update DB
-                    IfDb.Execute("UPDATE email SET mail_date = '" & CStr(tmpsentmail.SentOn) & "', entryid = '" & Replace(CStr(tmpmailitem.EntryID), "'", "''") & "' WHERE mail_id = " & CLng(tmpsentmail.Mileage))
+                    IfDb.Execute("UPDATE email SET mail_date = " & dbDate(tmpsentmail.SentOn) & ", entryid = '" & Replace(CStr(tmpmailitem.EntryID), "'", "''") & "' WHERE mail_id = " & CLng(tmpsentmail.Mileage))
                 End If
                 ' Clearing Mileage stops later saves of this mail from repeating the swap. This
                 ' also happens when no database row matched.

@@ -79,8 +79,9 @@ Public Class clsAppTrack
 
     Protected Overrides Sub m_inspector_InspectorEvents_Event_Activate()
         MyBase.m_inspector_InspectorEvents_Event_Activate()
-        ' Runs after the base handler, so the tracked state decides the final enabled value.
-        m_OfTrackControl.Enabled = Not trackedApp(m_OlAppItem.entryId)
+        ' Runs after the base handler, so the tracked state decides the final enabled value while
+        ' the tracking form is not open.
+        If m_trackForm Is Nothing OrElse Not m_trackForm.FormOpen Then m_OfTrackControl.Enabled = Not trackedApp(m_OlAppItem.entryId)
     End Sub
 
 End Class

@@ -70,8 +70,8 @@ Public Class clsEmailTrack
     Protected Overrides Sub m_inspector_InspectorEvents_Event_Activate()
         MyBase.m_inspector_InspectorEvents_Event_Activate()
         ' Recomputed on every activation, after the base handler, from trackedMail for this
-        ' EntryID.
-        m_OfTrackControl.Enabled = Not trackedMail(m_OlMailItem.EntryID)
+        ' EntryID; while the tracking form is open the button stays disabled.
+        If m_trackForm Is Nothing OrElse Not m_trackForm.FormOpen Then m_OfTrackControl.Enabled = Not trackedMail(m_OlMailItem.EntryID)
     End Sub
 
 End Class

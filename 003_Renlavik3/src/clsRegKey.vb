@@ -6,23 +6,28 @@ Public Class clsRegKey
 
     ''' <summary>
     ''' Opens the key for writing, first under the current user and then under the local machine. If
-    ''' neither hive has it, m_key stays Nothing.
+    ''' neither hive has it, or the user may not write it there, m_key stays Nothing.
     ''' </summary>
     Public Sub New(ByRef subKey As String)
         m_key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(subKey, True)
         If m_key Is Nothing Then
-            m_key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(subKey, True)
+            Try
+                m_key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(subKey, True)
+            Catch exError As System.Security.SecurityException
+            End Try
         End If
     End Sub
 
     ''' <summary>
-    ''' A missing value gives defaultValue, which is then converted to Long.
+    ''' A missing value or key gives defaultValue, which is then converted to Long.
     ''' </summary>
     Function getLong(ByRef name As String, Optional ByVal defaultValue As Long = 0) As Long
+        If m_key Is Nothing Then Return defaultValue
         getLong = CLng(m_key.GetValue(name, defaultValue))
     End Function
 
     Function getString(ByRef name As String, Optional ByRef defaultValue As String = "") As String
+        If m_key Is Nothing Then Return defaultValue
         getString = CStr(m_key.GetValue(name, defaultValue))
     End Function
 
@@ -34,7 +39,9 @@ Public Class clsRegKey
     End Sub
 
     Sub saveLong(ByRef name As String, ByVal value As Long)
-        m_key.SetValue(name, value)
+        If Not m_key Is Nothing Then
+            m_key.SetValue(name, value)
+        End If
     End Sub
 
     Protected Overrides Sub Finalize()

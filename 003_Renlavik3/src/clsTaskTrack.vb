@@ -75,7 +75,7 @@ Public Class clsTaskTrack
     Protected Overrides Sub m_inspector_InspectorEvents_Event_Activate()
         MyBase.m_inspector_InspectorEvents_Event_Activate()
         ' Tracking may have changed while another window was active, so the button state is
-        ' checked again.
-        m_OfTrackControl.Enabled = Not trackedTask(m_OlTaskItem.EntryID)
+        ' checked again, unless the tracking form is open.
+        If m_trackForm Is Nothing OrElse Not m_trackForm.FormOpen Then m_OfTrackControl.Enabled = Not trackedTask(m_OlTaskItem.EntryID)
     End Sub
 End Class

@@ -75,12 +75,12 @@ Partial Public Class frmAppTrackForm
         'other wise the ProID will be = to "0" and will not be added.
         If proID <> "0" Then
             sSql = sSql & "proj_id, subject, creator, contact, start_date, end_date, entryid, orig_entryid) VALUES (" _
-                                  & cID & ", " & proID & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtCreator.Text, "") & "', '" & dbString(txtContact.Text, "") & "', '" & startDateTime _
-                                  & "', '" & endDateTime & "', '" & pMItem.EntryID & "', '" & CType(m_safeApp.Item, Outlook.AppointmentItem).EntryID & "')"
+                                  & cID & ", " & proID & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtCreator.Text, "") & "', '" & dbString(txtContact.Text, "") & "', " & dbDate(startDateTime) _
+                                  & ", " & dbDate(endDateTime) & ", '" & pMItem.EntryID & "', '" & CType(m_safeApp.Item, Outlook.AppointmentItem).EntryID & "')"
         Else
             sSql = sSql & "subject, creator, contact, start_date, end_date, entryid, orig_entryid) VALUES (" _
-                                  & cID & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtCreator.Text, "") & "', '" & dbString(txtContact.Text, "") & "', '" & startDateTime _
-                                  & "', '" & endDateTime & "', '" & pMItem.EntryID & "', '" & CType(m_safeApp.Item, Outlook.AppointmentItem).EntryID & "')"
+                                  & cID & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtCreator.Text, "") & "', '" & dbString(txtContact.Text, "") & "', " & dbDate(startDateTime) _
+                                  & ", " & dbDate(endDateTime) & ", '" & pMItem.EntryID & "', '" & CType(m_safeApp.Item, Outlook.AppointmentItem).EntryID & "')"
         End If
 
         IfDb.Execute(sSql)

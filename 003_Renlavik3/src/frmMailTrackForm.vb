@@ -56,7 +56,7 @@ Public Class frmMailTrackForm
         Else
             txtFrom.Text = m_safeMail.SenderName
         End If
-        For i = 0 To m_safeMail.Recipients.Count - 1
+        For i = 1 To m_safeMail.Recipients.Count
             recipients.Add(m_safeMail.Recipients.Item(i).Name)
         Next
         txtTo.Text = String.Join("; ", recipients)
@@ -140,8 +140,8 @@ Public Class frmMailTrackForm
                   sCompID & ", " & sProjId & _
                   ", '" & dbString(txtSubject.Text) & "', '" & _
                    dbString(txtFrom.Text) & "', '" & _
-                   dbString(txtTo.Text) & "', '" & _
-                   CDate(MailDate) & "', " & _
+                   dbString(txtTo.Text) & "', " & _
+                   dbDate(MailDate) & ", " & _
                    "True, '" & msg.EntryID & "', '" & _
                    (CType(m_safeMail.Item, MailItem).EntryID) & "')"
 
@@ -151,8 +151,8 @@ Public Class frmMailTrackForm
                     sCompID & ", " & sProjId & _
                     ", '" & dbString(txtSubject.Text) & "', '" & _
                     dbString(txtFrom.Text) & "', '" & _
-                    dbString(txtTo.Text) & "', '" & _
-                     CDate(MailDate) & "', " & _
+                    dbString(txtTo.Text) & "', " & _
+                     dbDate(MailDate) & ", " & _
                       "False, '" & msg.EntryID & "', '" & _
                       (CType(m_safeMail.Item, MailItem).EntryID) & "')"
             End If
@@ -165,7 +165,7 @@ Public Class frmMailTrackForm
                     dbString(txtSubject.Text) & "', '" & _
                     dbString(txtFrom.Text) & "', '" & _
                     dbString(txtTo.Text) & "', " & _
-                    "'" & CDate(MailDate) & "', True, " & _
+                    dbDate(MailDate) & ", True, " & _
                       "'" & msg.EntryID & "', '" & _
                       (CType(m_safeMail.Item, MailItem).EntryID) & "')"
             Else
@@ -175,7 +175,7 @@ Public Class frmMailTrackForm
                  dbString(txtSubject.Text) & "', '" & _
                  dbString(txtFrom.Text) & "', '" & _
                  dbString(txtTo.Text) & "', " & _
-                "'" & CDate(MailDate) & "', False, " & _
+                dbDate(MailDate) & ", False, " & _
                   "'" & msg.EntryID & "', '" & _
                   (CType(m_safeMail.Item, MailItem).EntryID) & "')"
             End If

@@ -45,14 +45,14 @@ Partial Public Class frmNoteTrackForm
                          + companyId + ", " _
                          + projectId_ + ", '" _
                          + dbString(txtCreator.Text, "") + "', '" _
-                         + dbString(txtText.Text, "") + "', '" _
-                         + CStr(todayDate) + "')"
+                         + dbString(txtText.Text, "") + "', " _
+                         + dbDate(todayDate) + ")"
             Else
                 sqlStr = sqlStr + "creator, note_text, note_date) VALUES (" _
                          + companyId + ", '" _
                          + dbString(txtCreator.Text, "") + "', '" _
-                         + dbString(txtText.Text, "") + "', '" _
-                         + CStr(todayDate) + "')"
+                         + dbString(txtText.Text, "") + "', " _
+                         + dbDate(todayDate) + ")"
             End If
         Else                                                                        'Existing notes
             sqlStr = "UPDATE notitie SET"
@@ -61,7 +61,7 @@ Partial Public Class frmNoteTrackForm
             End If
             sqlStr = sqlStr + " creator = '" + dbString(txtCreator.Text, "") + "', " _
                             + "note_text = '" + dbString(txtText.Text, "") + "', " _
-                            + "note_date = '" + CStr(todayDate) + "' WHERE note_id = " & CStr(m_noteId)
+                            + "note_date = " + dbDate(todayDate) + " WHERE note_id = " & CStr(m_noteId)
         End If
         IfDb.Execute(sqlStr)
         Call Cleanup()

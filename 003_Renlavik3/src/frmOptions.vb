@@ -34,8 +34,8 @@ Friend Class frmOptions
     Private Sub cmdSelectCalendar_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSelectCalendar.Click
         Dim tmpFolder As Outlook.MAPIFolder
 
-        ' The current folder is kept so it can be put back if the picked folder holds the wrong
-        ' item type.
+        ' The current folder is kept so it can be put back if the picker is cancelled or the
+        ' picked folder holds the wrong item type.
         tmpFolder = OlCalendarFolder
         OlCalendarFolder = clsAddin.OlNS.PickFolder
 
@@ -48,6 +48,8 @@ Friend Class frmOptions
                 MsgBox("The folder you have selected is not a calendar folder. Please select a valid calendar folder.", MsgBoxStyle.Exclamation)
                 OlCalendarFolder = tmpFolder
             End If
+        Else
+            OlCalendarFolder = tmpFolder
         End If
     End Sub
 
@@ -66,6 +68,8 @@ Friend Class frmOptions
                 MsgBox("The folder you have selected is not a contacts folder. Please select a valid contacts folder.", MsgBoxStyle.Exclamation)
                 OlContactsFolder = tmpFolder
             End If
+        Else
+            OlContactsFolder = tmpFolder
         End If
     End Sub
 
@@ -84,6 +88,8 @@ Friend Class frmOptions
                 MsgBox("The folder you have selected is not a task folder. Please select a valid task folder.", MsgBoxStyle.Exclamation)
                 OlTaskFolder = tmpFolder
             End If
+        Else
+            OlTaskFolder = tmpFolder
         End If
     End Sub
 
@@ -132,9 +138,9 @@ Friend Class frmOptions
 
 
     Private Function Apply() As Boolean
-        Dim success As Boolean = False
+        Dim success As Boolean = True
 
-        ' With no pending change, nothing is written and False is returned.
+        ' With no pending change, nothing is written and True is returned.
         If dirty Then
             ' dirty is cleared before validation, so a failed check does not keep the other
             ' settings pending.
@@ -249,6 +255,8 @@ Friend Class frmOptions
                 MsgBox("The folder you have selected is not a mail folder. Please select a valid mail folder.", MsgBoxStyle.Exclamation)
                 OlInboxFolder = tmpFolder
             End If
+        Else
+            OlInboxFolder = tmpFolder
         End If
     End Sub
 
@@ -267,6 +275,8 @@ Friend Class frmOptions
                 MsgBox("The folder you have selected is not a mail folder. Please select a valid mail folder.", MsgBoxStyle.Exclamation)
                 OlSentFolder = tmpFolder
             End If
+        Else
+            OlSentFolder = tmpFolder
         End If
     End Sub
 
@@ -296,8 +306,8 @@ Friend Class frmOptions
     End Sub
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
-        ' The form closes only when Apply returns True, meaning there were changes and every file
-        ' and folder check passed.
+        ' The form closes only when Apply returns True, meaning every file and folder check passed
+        ' or there was nothing left to save.
         If Apply() Then
             Me.Close()
         End If

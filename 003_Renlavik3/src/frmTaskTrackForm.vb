@@ -54,9 +54,9 @@ Partial Public Class frmTaskTrackForm
 
         strSQL = "INSERT INTO task (comp_id, "
         If strProjId <> "0" Then
-            strSQL = strSQL & "proj_id, subject, owner, contact, start_date, due_date, entryid, orig_entryid) VALUES (" & strCompId & ", " & strProjId & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtOwner.Text, "") & "', '" & dbString(txtContact.Text, "") & "', '" & startDate & "', '" & dueDate & "', '" & tmpTaskItem.EntryID & "', '" & CType(m_safeTask.Item, Outlook.TaskItem).EntryID & "')"
+            strSQL = strSQL & "proj_id, subject, owner, contact, start_date, due_date, entryid, orig_entryid) VALUES (" & strCompId & ", " & strProjId & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtOwner.Text, "") & "', '" & dbString(txtContact.Text, "") & "', " & dbDate(startDate) & ", " & dbDate(dueDate) & ", '" & tmpTaskItem.EntryID & "', '" & CType(m_safeTask.Item, Outlook.TaskItem).EntryID & "')"
         Else
-            strSQL = strSQL & "subject, owner, contact, start_date, due_date, entryid, orig_entryid) VALUES (" & strCompId & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtOwner.Text, "") & "', '" & dbString(txtContact.Text, "") & "', '" & startDate & "', '" & dueDate & "', '" & tmpTaskItem.EntryID & "', '" & CType(m_safeTask.Item, Outlook.TaskItem).EntryID & "')"
+            strSQL = strSQL & "subject, owner, contact, start_date, due_date, entryid, orig_entryid) VALUES (" & strCompId & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtOwner.Text, "") & "', '" & dbString(txtContact.Text, "") & "', " & dbDate(startDate) & ", " & dbDate(dueDate) & ", '" & tmpTaskItem.EntryID & "', '" & CType(m_safeTask.Item, Outlook.TaskItem).EntryID & "')"
         End If
 
         IfDb.Execute((strSQL))

@@ -346,7 +346,7 @@ Public Class frmTrackView
         Call refreshTasks()
         Call refreshDocs()
         Call refreshNotes()
-        mniDelete.Enabled = lvwTracks.Items.Count > 0
+        mniDelete.Enabled = lvwTracks.SelectedItems.Count > 0
     End Sub
 
     Private Sub newMail()
@@ -355,8 +355,8 @@ Public Class frmTrackView
         mailItem.Item = clsAddin.OlApp.CreateItem(Outlook.OlItemType.olMailItem)
         If Not m_thisContact Is Nothing Then
             mailItem.Recipients.Add(m_thisContact.Email1Address)
-            If Not mailItem.Recipients.Item(0).Resolved Then
-                mailItem.Recipients.Item(0).Resolve(False)
+            If Not mailItem.Recipients.Item(1).Resolved Then
+                mailItem.Recipients.Item(1).Resolve(False)
             End If
         End If
         If lstProjects.SelectedIndex = -1 Then
@@ -554,6 +554,8 @@ err:
             ' The contact is looked up in the contacts store. When it is set, newMail adds it as a
             ' recipient, and newApp and newTask link it.
             m_thisContact.Item = clsAddin.OlNS.GetItemFromID(entryId, OlContactsFolder.StoreID)
+        Else
+            m_thisContact = Nothing
         End If
 
         'get company id

@@ -47,6 +47,13 @@ Module modFunctions
             dbNumber = s
         End If
     End Function
+    ''' <summary>
+    ''' Jet's date literal, month first, e.g. #07/08/2026 14:00:00# for 8 July: Jet reads it the
+    ''' same whatever the regional settings.
+    ''' </summary>
+    Public Function dbDate(ByVal d As Date) As String
+        dbDate = "#" & d.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
+    End Function
 
     ''' <summary>
     ''' Matching ignores case and returns the first index, or -1 when not found.
