@@ -142,6 +142,11 @@ Namespace DAO
             m_pos += 1
         End Sub
 
+        ''' <summary>Lets go of the rows: a closed recordset has no current record.</summary>
+        Public Sub Close()
+            m_rows.Clear()
+        End Sub
+
         Public ReadOnly Property Fields() As Fields
             Get
                 Return New Fields(Me)

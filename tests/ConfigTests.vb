@@ -63,6 +63,8 @@ Public Class ConfigTests
     Public Sub ServerConfigurationCreatesTheFoldersAndMovesTheDatabase()
         Dim chosen As String = NewFolder()
         Dim config As frmConfig = StartServer(chosen)
+        ' Browsing again and cancelling keeps the folder picked.
+        Answering(AddressOf config.cmdBrowseOutlook.PerformClick, "Cancel")
         Assert.Equal("All Public Folders", config.txtIfFolder.Text)
         config.cmdOk.PerformClick()
         Assert.True(config.IsDisposed)

@@ -46,10 +46,14 @@ Public Class frmConfig
             m_configAddinForm.ShowDialog(Me)
             Me.Close()
         Else
-            m_OlApp = New Outlook.ApplicationClass
+            Try
+                m_OlApp = New Outlook.ApplicationClass
+            Catch comEx As System.Runtime.InteropServices.COMException
+            End Try
             If (m_OlApp Is Nothing) Then
                 MsgBox("Could not create Outlook object. This configuration can only be run on a machine that has Outlook installed.", MsgBoxStyle.Critical, "Renlavik")
                 Me.Close()
+                Exit Sub
             End If
             ' The namespace is kept for the Outlook browse button, which calls PickFolder on it.
             m_OlNamespace = m_OlApp.GetNamespace("MAPI")
@@ -99,6 +103,7 @@ Public Class frmConfig
             ifFolder = m_mapiFolder.Folders.Add("Renlavik3")
         Catch comEx As System.Runtime.InteropServices.COMException
             MsgBox("Could not create Renlavik folder. Error: " & comEx.Message & " Note: this configuration can only be done by someone with suitable Outlook folder creation proviliges.", MsgBoxStyle.Critical, "Renlavik")
+            db.Close()
             Exit Sub
         End Try
         ' The default folder type decides what each subfolder holds: mail, calendar items or
@@ -178,9 +183,10 @@ Public Class frmConfig
     End Sub
 
     Private Sub cmdBrowseOutlook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowseOutlook.Click
-        ' PickFolder returns Nothing when the user cancels.
-        m_mapiFolder = m_OlNamespace.PickFolder
-        If m_mapiFolder Is Nothing Then Exit Sub
+        ' PickFolder returns Nothing when the user cancels, and the folder picked before stays.
+        Dim picked As Outlook.MAPIFolder = m_OlNamespace.PickFolder
+        If picked Is Nothing Then Exit Sub
+        m_mapiFolder = picked
         txtIfFolder.Text = m_mapiFolder.Name
     End Sub
 End Class

@@ -69,6 +69,7 @@ Public Class frmConfigAddin
             MsgBox("An error has occurred while querying the database. " & _
             "Make sure you have selected the correct database. Additional information: " & c.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, _
             "Renlavik")
+            db.Close()
             Exit Sub
         End Try
 
@@ -76,6 +77,7 @@ Public Class frmConfigAddin
         If configGlobal.RecordCount(rsSetup) <> 3 Then
             ' Also shown for an empty table; nothing is saved to the registry before this check.
             MsgBox("Invalid database. Could not find setupdata table.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, "Renlavik")
+            db.Close()
             Exit Sub
         End If
 
@@ -99,6 +101,8 @@ Public Class frmConfigAddin
         'set taskvalue
         config.saveString("PublicTask", CType(rsSetup.Fields(2).Value, String))
         config.saveString("PublicTaskStore", CType(rsSetup.Fields(1).Value, String))
+        rsSetup.Close()
+        db.Close()
 
         Me.Close()
 
