@@ -23,6 +23,14 @@ Public Class ManagerTests
         Return item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray()
     End Function
 
+    ''' <summary>The lines of xwininfo's tree of the display's windows that hold the text.</summary>
+    Private Function Windows(ByVal text As String) As String()
+        Dim info As Process = Process.Start(New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim lines As String() = info.StandardOutput.ReadToEnd().Split(ControlChars.Lf)
+        info.WaitForExit()
+        Return lines.Where(Function(l) l.Contains(text)).ToArray()
+    End Function
+
     <Fact>
     Public Sub StartListsEveryColumnOfEachProject()
         AddProject("Bridge")
@@ -30,6 +38,21 @@ Public Class ManagerTests
         Assert.Equal({"Bridge", "ann", "open", "5000", "40", "big", CStr(#1/2/2026#), CStr(#3/4/2026#), "yes"}, Texts(manager.lvwProjects.Items(0)))
         manager.cmdClose.PerformClick()
         Assert.True(manager.IsDisposed)
+
+        ' Without the registry key the start says that it could not open the database.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(KeyName)
+        Dim before As String() = Windows("""Renlavik"":")
+        Dim run As Process = Process.Start(New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Manager.exe") & """") With {.UseShellExecute = False})
+        Try
+            For i As Integer = 1 To 300
+                If run.HasExited OrElse Windows("""Renlavik"":").Except(before).Any() Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.False(run.HasExited)
+            Assert.Single(Windows("""Renlavik"":").Except(before))
+        Finally
+            If Not run.HasExited Then run.Kill()
+        End Try
     End Sub
 
     <Fact>
@@ -46,19 +69,26 @@ Public Class ManagerTests
 
     <Fact>
     Public Sub DoubleClickEditsAProjectAndEveryValueComesBack()
-        AddProject("Bridge")
-        Dim manager As frmManager = Start()
-        manager.lvwProjects.Items(0).Selected = True
-        Raise(manager.lvwProjects, "DoubleClick")
-        Dim edit As frmAddProject = CType(manager.OwnedForms(0), frmAddProject)
-        Assert.Equal(#3/4/2026#, edit.dtpEnd.Value)
-        Assert.True(edit.chkCompleted.Checked)
-        edit.txtName.Text = "Tunnel"
-        edit.dtpStart.Value = #5/6/2027#
-        edit.chkCompleted.Checked = False
-        edit.cmdOk.PerformClick()
-        Assert.Equal({"Tunnel", "ann", "open", "5000", "40", "big", CStr(#5/6/2027#), CStr(#3/4/2026#), "no"}, Texts(manager.lvwProjects.Items(0)))
-        Assert.Equal(1, manager.lvwProjects.Items.Count)
+        ' On a machine whose regional settings put the day first.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            AddProject("Bridge")
+            Dim manager As frmManager = Start()
+            manager.lvwProjects.Items(0).Selected = True
+            Raise(manager.lvwProjects, "DoubleClick")
+            Dim edit As frmAddProject = CType(manager.OwnedForms(0), frmAddProject)
+            Assert.Equal(#3/4/2026#, edit.dtpEnd.Value)
+            Assert.True(edit.chkCompleted.Checked)
+            edit.txtName.Text = "Tunnel"
+            edit.dtpStart.Value = #5/6/2027#
+            edit.chkCompleted.Checked = False
+            edit.cmdOk.PerformClick()
+            Assert.Equal({"Tunnel", "ann", "open", "5000", "40", "big", CStr(#5/6/2027#), CStr(#3/4/2026#), "no"}, Texts(manager.lvwProjects.Items(0)))
+            Assert.Equal(1, manager.lvwProjects.Items.Count)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>

@@ -53,8 +53,10 @@ Public Class frmAddProject
             ' when an existing project is renamed.
             If (CType(rs.Fields(0).Value, Integer) > 0) Then
                 MsgBox("A project with this name already exists, please select a different name", MsgBoxStyle.Exclamation, "Renlavik")
+                rs.Close()
                 Exit Sub
             End If
+            rs.Close()
 
             strSql = "INSERT INTO project ( " & _
               "name, originator, status, turnover, " & _
@@ -67,8 +69,8 @@ Public Class frmAddProject
                 dbNumber(txtTurnover.Text) & ", " & _
                 dbNumber(txtOpportunity.Text) & ", " & _
                 "'" & dbString(txtDescription.Text) & "', " & _
-                "#" & dtpStart.Value & "#, " & _
-                "#" & dtpEnd.Value & "#, " & _
+                dbDate(dtpStart.Value) & ", " & _
+                dbDate(dtpEnd.Value) & ", " & _
                 chkCompleted.Checked & " )"
         Else
             strSql = "UPDATE project SET name = '" & dbString(txtName.Text) & "', " & _
@@ -77,8 +79,8 @@ Public Class frmAddProject
                 "turnover = " & dbNumber(txtTurnover.Text) & ", " & _
                 "opportunity = " & dbNumber(txtOpportunity.Text) & ", " & _
                 "description = '" & dbString(txtDescription.Text) & "', " & _
-                "startdate = #" & dtpStart.Value & "#, " & _
-                "enddate = #" & dtpEnd.Value & "#, " & _
+                "startdate = " & dbDate(dtpStart.Value) & ", " & _
+                "enddate = " & dbDate(dtpEnd.Value) & ", " & _
                 "completed = " & chkCompleted.Checked & _
                 " WHERE proj_id = " & m_projId
         End If

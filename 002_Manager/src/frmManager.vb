@@ -17,8 +17,11 @@ Partial Public Class frmManager
 
         key = New clsRegKey(subKey)
         ' The database path is the "Database" value under this key; an empty string is passed when
-        ' it is missing.
-        IfDb = engine.OpenDatabase(key.getString("Database", ""))
+        ' it is missing. A path that can't be opened leaves IfDb Nothing.
+        Try
+            IfDb = engine.OpenDatabase(key.getString("Database", ""))
+        Catch exError As System.Runtime.InteropServices.COMException
+        End Try
 
         ' Ending here stops the whole application, so RefreshProjects never runs without a
         ' database.
@@ -63,6 +66,7 @@ Partial Public Class frmManager
             Call lvwProjects.Items.Add(Item)
             recordset.MoveNext()
         Next
+        recordset.Close()
     End Sub
 
     Private Sub lvwProjects_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwProjects.SelectedIndexChanged
