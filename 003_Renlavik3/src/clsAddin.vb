@@ -515,6 +515,7 @@ Imports Redemption
                     'Update DB
                     IfDb.Execute("UPDATE email SET mail_date = " & dbDate(tmpsentmail.SentOn) & ", entryid = '" & Replace(CStr(tmpmailitem.EntryID), "'", "''") & "' WHERE mail_id = " & CLng(tmpsentmail.Mileage))
                 End If
+                tmpRecordset.Close()
                 ' Clearing Mileage stops later saves of this mail from repeating the swap. This
                 ' also happens when no database row matched.
                 tmpsentmail.Mileage = ""
@@ -553,6 +554,7 @@ NoLuck:
                 'Update DB
                 IfDb.Execute("UPDATE appointment SET entryid = '" & Replace(tmpMoveItem.EntryID, "'", "''") & "', subject = '" & Replace(tmpChangeItem.Subject, "'", "''") & "' WHERE orig_entryid = '" & Replace(tmpChangeItem.EntryID, "'", "''") & "'")
             End If
+            tmpRecordset.Close()
         End If
 NoLuck:
     End Sub
@@ -584,6 +586,7 @@ NoLuck:
                 'Update DB
                 IfDb.Execute("UPDATE task SET entryid = '" & Replace(tmpMoveItem.EntryID, "'", "''") & "', subject = '" & Replace(tmpChangeItem.Subject, "'", "''") & "' WHERE orig_entryid = '" & Replace(tmpChangeItem.EntryID, "'", "''") & "'")
             End If
+            tmpRecordset.Close()
         End If
 NoLuck:
     End Sub
@@ -692,8 +695,9 @@ NoLuck:
     End Sub
 
     Private Shared Sub OfCmbBarCompany_Change(ByVal Ctrl As Office.CommandBarComboBox) Handles OfCmbBarCompany.Change
-        SetButtonState()
-        OfButBarTrackView.Caption = "'"
+        ' The company the user chose stays in the box: only Trackview follows it.
+        OfButBarTrackView.Enabled = Not (OfCmbBarCompany.Text = "")
+        OfButBarTrackView.Caption = "Trackview for '" & OfCmbBarCompany.Text & "'"
     End Sub
 
     Friend Shared Sub FillCompanies()
@@ -709,6 +713,7 @@ NoLuck:
             OfCmbBarCompany.AddItem(CString)
             CRecordset.MoveNext()
         Next counter
+        CRecordset.Close()
 
     End Sub
 

@@ -53,11 +53,11 @@ Public Class clsAppTrack
             m_OlAppItem.Save()
         End If
 
-        ' Only the first link is checked. It is passed to the form only when that contact lives in
-        ' OlContactsFolder.
+        ' Only the first link is checked. It is passed to the form only when it is a contact that
+        ' lives in OlContactsFolder.
         If m_OlAppItem.Links.Count > 0 Then
-            OlContact = m_OlAppItem.Links.Item(1).Item
-            If equalFolders(OlContact.Parent, OlContactsFolder) = True Then
+            OlContact = TryCast(m_OlAppItem.Links.Item(1).Item, Outlook.ContactItemClass)
+            If Not OlContact Is Nothing AndAlso equalFolders(OlContact.Parent, OlContactsFolder) = True Then
                 apptOfEditedContact = True
             End If
         End If

@@ -107,6 +107,7 @@ Public Class clsContactEdit
             m_oldCompany = newCompany
 
         End If
+        compNameRS.Close()
 
     End Sub
 

@@ -25,7 +25,7 @@ Public Class clsItemTrack
 
         Dim i As Integer
 
-        For i = 1 To m_inspector.CommandBars.Count
+        For i = m_inspector.CommandBars.Count To 1 Step -1
             If m_inspector.CommandBars(i).Name = "Renlavik" Then
                 m_inspector.CommandBars(i).Delete()
             End If

@@ -50,10 +50,10 @@ Public Class clsTaskTrack
         ' check if Task is linked to contact
         If (m_OlTaskItem.Links.Count > 0) Then
             ' Only the first link is considered.
-            olContact = m_OlTaskItem.Links.Item(1).Item
-            ' The contact goes with the task only when it is in the contacts folder. Otherwise the
-            ' task is tracked without it.
-            If equalFolders(olContact.Parent, OlContactsFolder) Then LinkedToContact = True
+            olContact = TryCast(m_OlTaskItem.Links.Item(1).Item, Outlook.ContactItemClass)
+            ' The contact goes with the task only when it is a contact in the contacts folder.
+            ' Otherwise the task is tracked without it.
+            If Not olContact Is Nothing AndAlso equalFolders(olContact.Parent, OlContactsFolder) Then LinkedToContact = True
         End If
 
         hideInactive()

@@ -36,6 +36,7 @@ Public Class frmItemTrackForm
 			cmbCompany.Items.Add((compName))
 			comps.MoveNext()
 		Next 
+		comps.Close()
 	End Sub
 	
 	''' <summary>
@@ -69,6 +70,7 @@ Public Class frmItemTrackForm
 			End If
 			projs.MoveNext()
 		Next 
+		projs.Close()
 	End Sub
 	
 	Public Sub Cleanup()

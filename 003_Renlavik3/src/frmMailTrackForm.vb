@@ -199,6 +199,7 @@ Public Class frmMailTrackForm
             'send mailitem
             m_safeMail.Send()
         End If
+        rsProj.Close()
 
         Cleanup() 'just some housekeeping to do
         ' The inspector closes after Cleanup; olDiscard drops unsaved edits, and the message has

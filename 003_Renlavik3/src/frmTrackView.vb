@@ -116,6 +116,7 @@ Public Class frmTrackView
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
         Next i
+        rst.Close()
     End Sub
 
     Private Sub refreshApps()
@@ -175,6 +176,7 @@ Public Class frmTrackView
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
         Next i
+        rst.Close()
     End Sub
 
     Private Sub refreshTasks()
@@ -242,6 +244,7 @@ Public Class frmTrackView
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
         Next i
+        rst.Close()
     End Sub
 
     Private Sub refreshNotes()
@@ -289,6 +292,7 @@ Public Class frmTrackView
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
         Next i
+        rst.Close()
     End Sub
 
     Private Sub refreshDocs()
@@ -333,6 +337,7 @@ Public Class frmTrackView
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
         Next i
+        rst.Close()
     End Sub
 
     ''' <summary>
@@ -571,6 +576,7 @@ err:
             ' An unknown company name is added, and its new id is used from here on.
             m_compId = addCompany(str)
         End If
+        rst.Close()
 
         fraTrack.Text = "Tracked items for " & str
         Me.lstProjects.Enabled = True
@@ -592,6 +598,7 @@ err:
             m_projIds.Add(CInt(rst.Fields(0).Value))
             rst.MoveNext()
         Next i
+        rst.Close()
         lstProjects.SelectedIndex = lstProjects.Items.Add("<none>")
         m_projIds.Add(0)
 
