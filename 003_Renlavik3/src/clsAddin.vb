@@ -695,8 +695,7 @@ NoLuck:
     End Sub
 
     Private Shared Sub OfCmbBarCompany_Change(ByVal Ctrl As Office.CommandBarComboBox) Handles OfCmbBarCompany.Change
-        ' The company the user chose stays in the box: only Trackview follows it.
-        OfButBarTrackView.Enabled = Not (OfCmbBarCompany.Text = "")
+        SetButtonState()
         OfButBarTrackView.Caption = "Trackview for '" & OfCmbBarCompany.Text & "'"
     End Sub
 
