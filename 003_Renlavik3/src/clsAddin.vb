@@ -34,7 +34,7 @@ Imports Redemption
     Friend Shared WithEvents OlInspectors As Outlook.Inspectors 'New inspector object
     Friend Shared OlNS As Outlook.NameSpace
     Friend Shared optionsForm As frmOptions
-    Friend Shared openContacts(15) As clsContactEdit
+    Friend Shared openContacts(MAXCONTACTS) As clsContactEdit
     Friend Shared aboutForm As New frmAbout
     Friend Shared warningForm As New frmPublicWarning
     Friend Shared wordForm As New frmWordWarning
@@ -99,12 +99,12 @@ Imports Redemption
         ' and openContacts; slot 0 of those arrays is never used. Each tracked window takes
         ' the first free number; when a pool is empty, further windows open untracked.
         itemTrackIndices = New Collection
-        For counter = 1 To 15
+        For counter = 1 To MAXTRACKITEMS
             itemTrackIndices.Add(counter)
         Next
 
         contactIndices = New Collection
-        For counter = 1 To 15
+        For counter = 1 To MAXCONTACTS
             contactIndices.Add(counter)
         Next
 
@@ -392,11 +392,11 @@ Imports Redemption
             Next
 
             ' Index 0 of these arrays is never used.
-            For counter = 1 To 15
+            For counter = 1 To MAXTRACKITEMS
                 openTrackItems(counter) = Nothing
             Next
 
-            For counter = 1 To 15
+            For counter = 1 To MAXCONTACTS
                 openContacts(counter) = Nothing
             Next
 

@@ -251,7 +251,7 @@ Public Class clsContactEdit
                 End If
             End If
         Else
-            Select Case MsgBox("Do you want to save changes?", 51, "Renlavik")
+            Select Case MsgBox("Do you want to save changes?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Exclamation, "Renlavik")
                 Case MsgBoxResult.Yes
                     m_OlContactItem.Save()
                     If m_OlContactItem.CompanyName <> m_oldCompany Then

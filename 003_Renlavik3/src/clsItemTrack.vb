@@ -62,7 +62,7 @@ Public Class clsItemTrack
 
         ' Walks slots 1 to 15 of openTrackItems. Slots listed in itemTrackIndices are skipped, and
         ' any other item with a different EntryID has its form hidden.
-        For i = 1 To 15
+        For i = 1 To MAXTRACKITEMS
             itemsCurrentlyOpen = False
             For Each j In itemTrackIndices
                 If i = j Then
