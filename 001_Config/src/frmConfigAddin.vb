@@ -27,8 +27,7 @@ Public Class frmConfigAddin
 
         ' Stores the full path of the .mdb file, which the Ok handler opens as the database.
         If dlgBrowse.ShowDialog(Me) = DialogResult.OK Then
-            Dim strFileName As String = dlgBrowse.FileName
-            txtDatabaseLoc.Text = strFileName
+            txtDatabaseLoc.Text = dlgBrowse.FileName
         End If
     End Sub
 

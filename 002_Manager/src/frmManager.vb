@@ -37,7 +37,6 @@ Partial Public Class frmManager
         Dim Item As ListViewItem
         Dim recordset As DAO.Recordset
         Dim ID As Integer
-        Dim Subitem As ListViewItem.ListViewSubItem
 
         Call lvwProjects.Items.Clear()
         ' Fields are read by position: field 0 is the ID, kept only in Tag; fields 1 to 8 fill the
@@ -50,17 +49,17 @@ Partial Public Class frmManager
             Item.Text = CType(recordset.Fields(1).Value, String)
             ID = CInt(recordset.Fields(0).Value)
 
-            Subitem = Item.SubItems.Add(CType(recordset.Fields(2).Value, String))
-            Subitem = Item.SubItems.Add(CType(recordset.Fields(3).Value, String))
-            Subitem = Item.SubItems.Add(CType(recordset.Fields(4).Value, String))
-            Subitem = Item.SubItems.Add(CType(recordset.Fields(5).Value, String))
-            Subitem = Item.SubItems.Add(CType(recordset.Fields(6).Value, String))
-            Subitem = Item.SubItems.Add(CType(recordset.Fields(7).Value, String))
-            Subitem = Item.SubItems.Add(CType(recordset.Fields(8).Value, String))
+            Item.SubItems.Add(CType(recordset.Fields(2).Value, String))
+            Item.SubItems.Add(CType(recordset.Fields(3).Value, String))
+            Item.SubItems.Add(CType(recordset.Fields(4).Value, String))
+            Item.SubItems.Add(CType(recordset.Fields(5).Value, String))
+            Item.SubItems.Add(CType(recordset.Fields(6).Value, String))
+            Item.SubItems.Add(CType(recordset.Fields(7).Value, String))
+            Item.SubItems.Add(CType(recordset.Fields(8).Value, String))
             If (CType(recordset.Fields(9).Value, Boolean)) Then
-                Subitem = Item.SubItems.Add("yes")
+                Item.SubItems.Add("yes")
             Else
-                Subitem = Item.SubItems.Add("no")
+                Item.SubItems.Add("no")
             End If
             Item.Tag = ID
             Call lvwProjects.Items.Add(Item)

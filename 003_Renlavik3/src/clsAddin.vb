@@ -3,10 +3,7 @@ Option Explicit On
 
 Imports Extensibility
 Imports System.Runtime.InteropServices
-Imports System.Threading
-Imports Office
 Imports System.Windows.Forms
-Imports System.Reflection
 Imports Redemption
 
 
@@ -226,8 +223,6 @@ Imports Redemption
             Else
                 OlContactsFolder = OlNS.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderContacts)
             End If
-            strContId = IfKey.getString("Contacts", "")
-            strContStore = IfKey.getString("ContactsStore", "")
 
             returnValue = True
         End If
@@ -513,7 +508,7 @@ Imports Redemption
                     'Delete original
                     CType(OlNS.GetItemFromID(CStr(tmpRecordset.Fields(0).Value), OlPublicMailFolder.StoreID), Outlook.MailItem).Delete()
                     'Update DB
-                    IfDb.Execute("UPDATE email SET mail_date = " & dbDate(tmpsentmail.SentOn) & ", entryid = '" & Replace(CStr(tmpmailitem.EntryID), "'", "''") & "' WHERE mail_id = " & CLng(tmpsentmail.Mileage))
+                    IfDb.Execute("UPDATE email SET mail_date = " & dbDate(tmpsentmail.SentOn) & ", entryid = '" & Replace(tmpmailitem.EntryID, "'", "''") & "' WHERE mail_id = " & CLng(tmpsentmail.Mileage))
                 End If
                 tmpRecordset.Close()
                 ' Clearing Mileage stops later saves of this mail from repeating the swap. This

@@ -44,8 +44,4 @@ Public Class clsRegKey
         End If
     End Sub
 
-    Protected Overrides Sub Finalize()
-        MyBase.Finalize()
-    End Sub
-
 End Class

@@ -88,7 +88,7 @@ Partial Public Class frmAppTrackForm
         Cleanup()
 
         'close this appointment Inspector
-        CType(CType(clsAddin.OlApp, Outlook._Application).ActiveInspector, Outlook.InspectorClass).Close(Outlook.OlInspectorClose.olDiscard)
+        CType(clsAddin.OlApp.ActiveInspector, Outlook.InspectorClass).Close(Outlook.OlInspectorClose.olDiscard)
         pMItem = Nothing
 
     End Sub

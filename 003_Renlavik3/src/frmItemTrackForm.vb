@@ -33,7 +33,7 @@ Public Class frmItemTrackForm
 			compName = CStr(comps.Fields(1).Value)
 			' Company names are the collection keys, so a repeated name makes Add throw.
 			m_compIds.Add(comps.Fields(0).Value, compName)
-			cmbCompany.Items.Add((compName))
+			cmbCompany.Items.Add(compName)
 			comps.MoveNext()
 		Next 
 		comps.Close()
@@ -66,7 +66,7 @@ Public Class frmItemTrackForm
 			If Not CBool(projs.Fields(2).Value) Then
 				projName = CStr(projs.Fields(1).Value)
 				m_projIds.Add(projs.Fields(0).Value, projName)
-				cmbProject.Items.Add((projName))
+				cmbProject.Items.Add(projName)
 			End If
 			projs.MoveNext()
 		Next 

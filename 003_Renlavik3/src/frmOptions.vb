@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports VB = Microsoft.VisualBasic
-
 ''' <summary>
 ''' Options dialog. Each edit sets a per-setting flag plus dirty, and Apply writes to IfKey only the
 ''' settings whose flag is set.
@@ -15,11 +13,8 @@ Friend Class frmOptions
     ''' it writes.
     ''' </summary>
     Dim dirty As Boolean
-    Dim sBuffer As String
-    Dim sWBuffer As String
     Dim dBChanged As Boolean
     Dim tempChanged As Boolean
-    Dim wordChanged As Boolean
     Dim contactsChanged As Boolean
     Dim inboxChanged As Boolean
     Dim sentChanged As Boolean
@@ -95,7 +90,6 @@ Friend Class frmOptions
 
     Private Sub cmdDbBrowse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDbBrowse.Click
         Dim dlgFile As New System.Windows.Forms.OpenFileDialog
-        Dim fName As String
 
         dlgFile.Filter = "Access databases (*.mdb)|*.mdb"
         dlgFile.Title = "Please select the directory on the server where your central database is located."
@@ -103,8 +97,7 @@ Friend Class frmOptions
 
         If dlgFile.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
 
-            fName = dlgFile.FileName
-            txtDatabase.Text = fName
+            txtDatabase.Text = dlgFile.FileName
 
             dBChanged = True
             setDirty()
@@ -112,8 +105,6 @@ Friend Class frmOptions
     End Sub
 
     Private Sub cmdTemplateBrowse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdTemplateBrowse.Click
-        Dim folder As String
-
         Dim dlgFolder As New BrowseForFolder
 
         ' Set up properties for the dialog
@@ -122,8 +113,7 @@ Friend Class frmOptions
 
         If dlgFolder.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-            folder = dlgFolder.Path
-            txtTemplates.Text = folder
+            txtTemplates.Text = dlgFolder.Path
 
             tempChanged = True
             setDirty()
@@ -145,7 +135,6 @@ Friend Class frmOptions
             ' dirty is cleared before validation, so a failed check does not keep the other
             ' settings pending.
             dirty = False
-            success = True
 
             'Start the saving...
             If dBChanged Then
@@ -289,7 +278,6 @@ Friend Class frmOptions
 
         dBChanged = False
         tempChanged = False
-        wordChanged = False
         inboxChanged = False
         sentChanged = False
 

@@ -59,7 +59,7 @@ Partial Public Class frmTaskTrackForm
             strSQL = strSQL & "subject, owner, contact, start_date, due_date, entryid, orig_entryid) VALUES (" & strCompId & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtOwner.Text, "") & "', '" & dbString(txtContact.Text, "") & "', " & dbDate(startDate) & ", " & dbDate(dueDate) & ", '" & tmpTaskItem.EntryID & "', '" & CType(m_safeTask.Item, Outlook.TaskItem).EntryID & "')"
         End If
 
-        IfDb.Execute((strSQL))
+        IfDb.Execute(strSQL)
         Cleanup()
         CType(clsAddin.OlApp.ActiveInspector, Outlook.InspectorClass).Close(Outlook.OlInspectorClose.olDiscard)
         tmpTaskItem = Nothing

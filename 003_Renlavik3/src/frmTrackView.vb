@@ -85,9 +85,6 @@ Public Class frmTrackView
                 col.Add(CInt(rst.Fields(5).Value), "projid")
             End If
             lvwSubItem = lvwItem.SubItems.Add(FormatDateTime(rst.Fields(3).Value, DateFormat.ShortDate))
-            If rst.Fields(0).Value Then
-            Else
-            End If
 
             ' Fixed-width digits: year, month, day, hour, minute, second. Format reads "mm" after
             ' "hh" as minutes and elsewhere as months, so sorting these strings as text sorts by
@@ -111,7 +108,7 @@ Public Class frmTrackView
             ' This compares against the last subitem added above. A mail counts as created here
             ' when the current user is the recipient of an incoming mail or the sender of an
             ' outgoing one.
-            col.Add(CBool(SafeCurrentUser.Name = lvwSubItem.Text), "createditem")
+            col.Add(SafeCurrentUser.Name = lvwSubItem.Text, "createditem")
             lvwItem.Tag = col
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
@@ -124,7 +121,6 @@ Public Class frmTrackView
         Dim fnd As Boolean
         Dim appItem As Outlook.AppointmentItem
         Dim lvwItem As ListViewItem
-        Dim lvwSubItem As ListViewItem.ListViewSubItem
         Dim rst As DAO.Recordset
         Dim str As String
 
@@ -146,7 +142,7 @@ Public Class frmTrackView
 
             lvwItem = New ListViewItem
             lvwItem.ImageIndex = 2
-            lvwSubItem = lvwItem.SubItems.Add(rst.Fields(0).Value)
+            lvwItem.SubItems.Add(rst.Fields(0).Value)
             On Error Resume Next
             ' An orig_entryid found in the calendar store becomes the row's entryid and sets
             ' createditem True. Otherwise the stored entryid is kept and createditem is False.
@@ -162,15 +158,15 @@ Public Class frmTrackView
             End If
 
             If TypeName(rst.Fields(1).Value) = "DBNull" Then
-                lvwSubItem = lvwItem.SubItems.Add("<none>")
+                lvwItem.SubItems.Add("<none>")
                 col.Add(0, "projid")
             Else
-                lvwSubItem = lvwItem.SubItems.Add(rst.Fields(1).Value)
+                lvwItem.SubItems.Add(rst.Fields(1).Value)
                 col.Add(CInt(rst.Fields(4).Value), "projid")
             End If
-            lvwSubItem = lvwItem.SubItems.Add(FormatDateTime(rst.Fields(2).Value, DateFormat.ShortDate))
+            lvwItem.SubItems.Add(FormatDateTime(rst.Fields(2).Value, DateFormat.ShortDate))
             col.Add(Format(rst.Fields(2).Value, "yyyymmddhhmmss"), "sortdate")
-            lvwSubItem = lvwItem.SubItems.Add(rst.Fields(6).Value)
+            lvwItem.SubItems.Add(rst.Fields(6).Value)
             col.Add(fnd, "createditem")
             lvwItem.Tag = col
             lvwTracks.Items.Add(lvwItem)
@@ -183,7 +179,6 @@ Public Class frmTrackView
         Dim i As Integer
         Dim fnd As Boolean
         Dim lvwItem As ListViewItem
-        Dim lvwSubItem As ListViewItem.ListViewSubItem
         Dim taskItem As Outlook.TaskItem
         Dim rst As DAO.Recordset
         Dim str As String
@@ -205,7 +200,7 @@ Public Class frmTrackView
 
             lvwItem = New ListViewItem
             lvwItem.ImageIndex = 3
-            lvwSubItem = lvwItem.SubItems.Add(rst.Fields(0).Value)
+            lvwItem.SubItems.Add(rst.Fields(0).Value)
             On Error Resume Next
             ' Same rule as for appointments: createditem tells the double-click handler whether
             ' entryid belongs to the task folder store or the public task folder store.
@@ -220,10 +215,10 @@ Public Class frmTrackView
             End If
 
             If TypeName(rst.Fields(1).Value) = "DBNull" Then
-                lvwSubItem = lvwItem.SubItems.Add("<none>")
+                lvwItem.SubItems.Add("<none>")
                 col.Add(0, "projid")
             Else
-                lvwSubItem = lvwItem.SubItems.Add(rst.Fields(1).Value)
+                lvwItem.SubItems.Add(rst.Fields(1).Value)
                 col.Add(CInt(rst.Fields(4).Value), "projid")
             End If
             Dim dt As Date
@@ -231,14 +226,14 @@ Public Class frmTrackView
             ' A due date in year 4501 is shown as "<?>". Its sortdate is set so it sorts after any
             ' real date.
             If dt.Year = 4501 Then
-                lvwSubItem = lvwItem.SubItems.Add("<?>")
+                lvwItem.SubItems.Add("<?>")
                 col.Add("99991231000000", "sortdate")
             Else
-                lvwSubItem = lvwItem.SubItems.Add(FormatDateTime(rst.Fields(2).Value, DateFormat.ShortDate))
+                lvwItem.SubItems.Add(FormatDateTime(rst.Fields(2).Value, DateFormat.ShortDate))
                 col.Add(Format(rst.Fields(2).Value, "yyyymmddhhmmss"), "sortdate")
             End If
-            lvwSubItem = lvwItem.SubItems.Add(rst.Fields(6).Value)
-            lvwSubItem = lvwItem.SubItems.Add(rst.Fields(8).Value)
+            lvwItem.SubItems.Add(rst.Fields(6).Value)
+            lvwItem.SubItems.Add(rst.Fields(8).Value)
             col.Add(fnd, "createditem")
             lvwItem.Tag = col
             lvwTracks.Items.Add(lvwItem)
@@ -287,7 +282,7 @@ Public Class frmTrackView
             lvwSubItem = lvwItem.SubItems.Add(rst.Fields(4).Value)
             ' A note counts as created here when its creator equals the current user's name.
             ' Double-click then opens the editable form instead of the read-only one.
-            col.Add(CBool(SafeCurrentUser.Name = lvwSubItem.Text), "createditem")
+            col.Add(SafeCurrentUser.Name = lvwSubItem.Text, "createditem")
             lvwItem.Tag = col
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
@@ -298,7 +293,6 @@ Public Class frmTrackView
     Private Sub refreshDocs()
         Dim i As Integer
         Dim lvwItem As ListViewItem
-        Dim lvwSubItem As ListViewItem.ListViewSubItem
         Dim rst As DAO.Recordset
         Dim str As String
 
@@ -319,20 +313,20 @@ Public Class frmTrackView
 
             lvwItem = New ListViewItem
             lvwItem.ImageIndex = 5
-            lvwSubItem = lvwItem.SubItems.Add(rst.Fields(0).Value)
+            lvwItem.SubItems.Add(rst.Fields(0).Value)
             col.Add(CStr(rst.Fields(5).Value), "loc")
             If TypeName(rst.Fields(1).Value) = "DBNull" Then
-                lvwSubItem = lvwItem.SubItems.Add("<none>")
+                lvwItem.SubItems.Add("<none>")
                 col.Add(0, "projid")
             Else
-                lvwSubItem = lvwItem.SubItems.Add(rst.Fields(1).Value)
+                lvwItem.SubItems.Add(rst.Fields(1).Value)
                 col.Add(CInt(rst.Fields(3).Value), "projid")
             End If
-            lvwSubItem = lvwItem.SubItems.Add(FormatDateTime(rst.Fields(2).Value, DateFormat.ShortDate))
+            lvwItem.SubItems.Add(FormatDateTime(rst.Fields(2).Value, DateFormat.ShortDate))
             col.Add(Format(rst.Fields(2).Value, "yyyymmddhhmmss"), "sortdate")
             lvwItem.SubItems.Add(rst.Fields(4).Value)
             ' A document counts as created here when its author equals the current user's name.
-            col.Add(CBool(SafeCurrentUser.Name = CStr(rst.Fields(4).Value)), "createditem")
+            col.Add(SafeCurrentUser.Name = CStr(rst.Fields(4).Value), "createditem")
             lvwItem.Tag = col
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
@@ -378,12 +372,11 @@ Public Class frmTrackView
 
     Private Sub newApp()
         Dim appItem As Redemption.SafeAppointmentItem
-        Dim objLink As Outlook.Link
 
         appItem = New SafeAppointmentItemClass
         appItem.Item = clsAddin.OlApp.CreateItem(Outlook.OlItemType.olAppointmentItem)
         If Not m_thisContact Is Nothing Then
-            objLink = CType(appItem.Item, Outlook.AppointmentItem).Links.Add(m_thisContact)
+            CType(appItem.Item, Outlook.AppointmentItem).Links.Add(m_thisContact)
         End If
         If lstProjects.SelectedIndex = -1 Then
             CType(appItem.Item, Outlook.AppointmentItem).Mileage = "0"
@@ -396,12 +389,11 @@ Public Class frmTrackView
 
     Private Sub newTask()
         Dim taskItem As Redemption.SafeTaskItem
-        Dim objLink As Outlook.Link
 
         taskItem = New SafeTaskItemClass
         taskItem.Item = clsAddin.OlApp.CreateItem(Outlook.OlItemType.olTaskItem)
         If Not m_thisContact Is Nothing Then
-            objLink = CType(taskItem.Item, Outlook.TaskItem).Links.Add(m_thisContact)
+            CType(taskItem.Item, Outlook.TaskItem).Links.Add(m_thisContact)
         End If
         If lstProjects.SelectedIndex = -1 Then
             CType(taskItem.Item, Outlook.TaskItem).Mileage = "0"
