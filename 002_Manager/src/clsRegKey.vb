@@ -1,4 +1,4 @@
-Imports Microsoft.win32
+Imports Microsoft.Win32
 Public Class clsRegKey
     Private m_key As RegistryKey
 

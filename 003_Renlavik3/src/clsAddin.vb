@@ -229,8 +229,8 @@ Imports Redemption
         Return returnValue
     End Function
     Private Shared Sub CreateButtons()
-        Dim OfBar As office.CommandBar
-        Dim OfPopTools As office.CommandBarPopup
+        Dim OfBar As Office.CommandBar
+        Dim OfPopTools As Office.CommandBarPopup
         Dim OfPopHelp As Office.CommandBarPopup
         Dim OfPopOptions As Office.CommandBarPopup
         Dim OfBarMenu As Office.CommandBar
@@ -312,7 +312,7 @@ Imports Redemption
 
         ' Outlook's own help button is found by its caption, including the accelerator, and its
         ' face is reused for both Renlavik help buttons.
-        itemButton = CType(CType(OlApp.ActiveExplorer.CommandBars("Menu Bar").Controls("&Help"), office.CommandBarPopup).Controls("Microsoft Outlook &Help"), office.CommandBarButton)
+        itemButton = CType(CType(OlApp.ActiveExplorer.CommandBars("Menu Bar").Controls("&Help"), Office.CommandBarPopup).Controls("Microsoft Outlook &Help"), Office.CommandBarButton)
         If Not itemButton Is Nothing Then
             itemButton.CopyFace()
             OfButBarHelp.PasteFace()
@@ -718,7 +718,7 @@ NoLuck:
         Dim TmpAppointmentItem As Outlook.AppointmentItem
         Dim TmpMailItem As Outlook.MailItem
         Dim TmpTaskItem As Outlook.TaskItem
-        Dim TmpSafeTaskItem As safeTaskItem
+        Dim TmpSafeTaskItem As SafeTaskItem
         Dim TmpParentFolder As Outlook.MAPIFolder
         Dim trackNumber As Integer
 

@@ -29,7 +29,7 @@ Public Class clsAppTrack
         ' form.
         If m_newItem Then m_appType = enmAppType.atNew
         ' The button is enabled only while trackedApp reports this EntryID as untracked.
-        m_OfTrackControl.Enabled = Not trackedApp(m_OlAppItem.entryId)
+        m_OfTrackControl.Enabled = Not trackedApp(m_OlAppItem.EntryID)
 
     End Sub
 
@@ -40,7 +40,7 @@ Public Class clsAppTrack
     End Property
 
     Protected Overrides Sub m_OfTrackControl_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
-        MyBase.m_OfTrackControl_click(Ctrl, CancelDefault)
+        MyBase.m_OfTrackControl_Click(Ctrl, CancelDefault)
 
         Dim OlContact As Outlook.ContactItemClass
         Dim apptOfEditedContact As Boolean
@@ -81,7 +81,7 @@ Public Class clsAppTrack
         MyBase.m_inspector_InspectorEvents_Event_Activate()
         ' Runs after the base handler, so the tracked state decides the final enabled value while
         ' the tracking form is not open.
-        If m_trackForm Is Nothing OrElse Not m_trackForm.FormOpen Then m_OfTrackControl.Enabled = Not trackedApp(m_OlAppItem.entryId)
+        If m_trackForm Is Nothing OrElse Not m_trackForm.FormOpen Then m_OfTrackControl.Enabled = Not trackedApp(m_OlAppItem.EntryID)
     End Sub
 
 End Class

@@ -292,7 +292,7 @@ Public Class clsContactEdit
             ' The path is quoted so that directories with spaces reach Explorer whole.
             Shell("explorer.exe """ & templatesLoc & """", AppWinStyle.NormalFocus)
         Else
-            MsgBox("Renlavik detected that you haven't yet specified a directory for your templates. Go to the RenlaVik Options (Tools menu -> Renlavik Options in the main Outlook explorer) to change the template directory.", MsgBoxStyle.OKOnly Or MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground, "Renlavik")
+            MsgBox("Renlavik detected that you haven't yet specified a directory for your templates. Go to the RenlaVik Options (Tools menu -> Renlavik Options in the main Outlook explorer) to change the template directory.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information Or MsgBoxStyle.MsgBoxSetForeground, "Renlavik")
         End If
 
     End Sub

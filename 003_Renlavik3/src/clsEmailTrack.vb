@@ -40,7 +40,7 @@ Public Class clsEmailTrack
     End Property
 
     Protected Overrides Sub m_OfTrackControl_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
-        MyBase.m_OfTrackControl_click(Ctrl, CancelDefault)
+        MyBase.m_OfTrackControl_Click(Ctrl, CancelDefault)
 
         Dim safeMail As New SafeMailItem
         safeMail.Item = m_OlMailItem
@@ -50,7 +50,7 @@ Public Class clsEmailTrack
             ' opened, but the saved draft remains.
             m_OlMailItem.Save()
             If safeMail.Recipients.Count = 0 Then
-                MsgBox("Email must have a recipient.", MsgBoxStyle.OKOnly Or MsgBoxStyle.Exclamation, "Renlavik")
+                MsgBox("Email must have a recipient.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "Renlavik")
                 Exit Sub
             End If
         End If

@@ -84,12 +84,12 @@ Public Class clsItemTrack
 
     End Sub
 
-    Protected Overrides Sub m_inspector_InspectorEvents_Event_activate()
+    Protected Overrides Sub m_inspector_InspectorEvents_Event_Activate()
 
         ' If this item's form is open, the others are hidden and this one is brought to the front.
         ' If it was closed, the Track button is re-enabled, and subclasses then correct that from
         ' the tracked state.
-        If Not m_trackform Is Nothing Then
+        If Not m_trackForm Is Nothing Then
             If m_trackForm.FormOpen Then
                 Me.hideInactive()
                 m_trackForm.MakeTopWindow()
@@ -108,8 +108,8 @@ Public Class clsItemTrack
 
         ' The form is closed together with its inspector, so no tracking form outlives its window.
         If Not m_trackForm Is Nothing Then
-            m_trackform.Close()
-            m_trackFOrm = Nothing
+            m_trackForm.Close()
+            m_trackForm = Nothing
         End If
 
         ' The window's slot is free again for the next tracked window.

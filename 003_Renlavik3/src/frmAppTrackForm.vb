@@ -53,7 +53,7 @@ Partial Public Class frmAppTrackForm
         Dim proID As String
         Dim cID As String
 
-        Dim pMItem As Outlook.AppointmentItem
+        Dim tmpAppItem As Outlook.AppointmentItem
 
         cID = CheckCompany(compId)
         proID = CheckProject(projectId)
@@ -62,11 +62,11 @@ Partial Public Class frmAppTrackForm
 
         endDateTime = CType(m_safeApp.Item, Outlook.AppointmentItem).End
 
-        pMItem = CType(m_safeApp.Item, Outlook.AppointmentItem).Copy
+        tmpAppItem = CType(m_safeApp.Item, Outlook.AppointmentItem).Copy
 
-        pMItem.Subject = pMItem.Subject & "(copy)"
+        tmpAppItem.Subject = tmpAppItem.Subject & "(copy)"
 
-        pMItem = pMItem.Move(OlPublicCalendarFolder)
+        tmpAppItem = tmpAppItem.Move(OlPublicCalendarFolder)
 
         sSql = "INSERT INTO appointment (comp_id, "
 
@@ -76,11 +76,11 @@ Partial Public Class frmAppTrackForm
         If proID <> "0" Then
             sSql = sSql & "proj_id, subject, creator, contact, start_date, end_date, entryid, orig_entryid) VALUES (" _
                                   & cID & ", " & proID & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtCreator.Text, "") & "', '" & dbString(txtContact.Text, "") & "', " & dbDate(startDateTime) _
-                                  & ", " & dbDate(endDateTime) & ", '" & pMItem.EntryID & "', '" & CType(m_safeApp.Item, Outlook.AppointmentItem).EntryID & "')"
+                                  & ", " & dbDate(endDateTime) & ", '" & tmpAppItem.EntryID & "', '" & CType(m_safeApp.Item, Outlook.AppointmentItem).EntryID & "')"
         Else
             sSql = sSql & "subject, creator, contact, start_date, end_date, entryid, orig_entryid) VALUES (" _
                                   & cID & ", '" & dbString(txtSubject.Text, "") & "', '" & dbString(txtCreator.Text, "") & "', '" & dbString(txtContact.Text, "") & "', " & dbDate(startDateTime) _
-                                  & ", " & dbDate(endDateTime) & ", '" & pMItem.EntryID & "', '" & CType(m_safeApp.Item, Outlook.AppointmentItem).EntryID & "')"
+                                  & ", " & dbDate(endDateTime) & ", '" & tmpAppItem.EntryID & "', '" & CType(m_safeApp.Item, Outlook.AppointmentItem).EntryID & "')"
         End If
 
         IfDb.Execute(sSql)
@@ -89,7 +89,7 @@ Partial Public Class frmAppTrackForm
 
         'close this appointment Inspector
         CType(clsAddin.OlApp.ActiveInspector, Outlook.InspectorClass).Close(Outlook.OlInspectorClose.olDiscard)
-        pMItem = Nothing
+        tmpAppItem = Nothing
 
     End Sub
 End Class

@@ -105,18 +105,18 @@ Public Class frmItemTrackForm
 	
 	Protected Function CheckCompany(ByVal compId As Integer) As String
 		If compId = -1 Then
-			Dim col As Integer
+			Dim compIdFound As Integer
 			Try 
-				col = m_compIds.Item(cmbCompany.Text)
+				compIdFound = m_compIds.Item(cmbCompany.Text)
 			Catch Er As System.ArgumentException
-				col = -1
+				compIdFound = -1
 			End Try
-			If col = -1 Then
+			If compIdFound = -1 Then
 				' A company name typed in but not in the list is created here, and the new
 				' record's id is returned.
 				CheckCompany = CStr(addCompany(cmbCompany.Text))
 			Else
-				CheckCompany = col.ToString
+				CheckCompany = compIdFound.ToString
 			End If
 		Else
 			CheckCompany = compId.ToString
@@ -124,14 +124,14 @@ Public Class frmItemTrackForm
 	End Function
 	
 	Protected Function CheckProject(ByVal projectId As Integer) As String
-		Dim col As Integer
+		Dim index As Integer
 		If projectId = -1 Then
 			If cmbProject.Text <> "" Then
-				col = OccursInCombo(cmbProject.Text, cmbProject)
-				If col = -1 Then
+				index = OccursInCombo(cmbProject.Text, cmbProject)
+				If index = -1 Then
 					CheckProject = "0"
 				Else
-					CheckProject = m_projIds.Item(cmbProject.Items(col))
+					CheckProject = m_projIds.Item(cmbProject.Items(index))
 				End If
 			Else
 				' "0" stands for no project.

@@ -187,8 +187,8 @@ Public Class frmMailTrackForm
         ' return the id of the email row just added.
         rsProj = IfDb.OpenRecordset("SELECT @@Identity")
         'and create a mailitem.mileage entry in Outlook that has
-        'the ID number of the tracked mail.  That way, ThisAddIn_ItemSend
-        'can add in the corresponding copy record.
+        'the ID number of the tracked mail.  That way, OlSentItems_ItemAdd
+        'in clsAddin can add in the corresponding copy record.
 
         'what mail id is this record???
         If m_mailType = enmMailType.mtNew Then

@@ -31,19 +31,19 @@ Partial Public Class frmNoteTrackForm
         Dim sqlStr As String
         Dim todayDate As Date
         Dim companyId As String
-        Dim projectId_ As String
+        Dim projId As String
 
         companyId = CheckCompany(compId)
-        projectId_ = CheckProject(projectId)
+        projId = CheckProject(projectId)
 
         todayDate = Today
 
         If m_noteId = -1 Then                                                       'New notes
             sqlStr = "INSERT INTO notitie (comp_id, "
-            If projectId_ <> "0" Then
+            If projId <> "0" Then
                 sqlStr = sqlStr + "proj_id, creator, note_text, note_date) VALUES (" _
                          + companyId + ", " _
-                         + projectId_ + ", '" _
+                         + projId + ", '" _
                          + dbString(txtCreator.Text, "") + "', '" _
                          + dbString(txtText.Text, "") + "', " _
                          + dbDate(todayDate) + ")"
@@ -56,8 +56,8 @@ Partial Public Class frmNoteTrackForm
             End If
         Else                                                                        'Existing notes
             sqlStr = "UPDATE notitie SET"
-            If projectId_ <> "0" Then
-                sqlStr = sqlStr + " proj_id = " + projectId_ + ","
+            If projId <> "0" Then
+                sqlStr = sqlStr + " proj_id = " + projId + ","
             End If
             sqlStr = sqlStr + " creator = '" + dbString(txtCreator.Text, "") + "', " _
                             + "note_text = '" + dbString(txtText.Text, "") + "', " _

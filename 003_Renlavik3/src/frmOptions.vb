@@ -14,7 +14,7 @@ Friend Class frmOptions
     ''' </summary>
     Dim dirty As Boolean
     Dim dBChanged As Boolean
-    Dim tempChanged As Boolean
+    Dim templatesChanged As Boolean
     Dim contactsChanged As Boolean
     Dim inboxChanged As Boolean
     Dim sentChanged As Boolean
@@ -115,7 +115,7 @@ Friend Class frmOptions
 
             txtTemplates.Text = dlgFolder.Path
 
-            tempChanged = True
+            templatesChanged = True
             setDirty()
         End If
 
@@ -162,26 +162,26 @@ Friend Class frmOptions
                 dBChanged = False
             End If
 
-            If tempChanged Then
+            If templatesChanged Then
                 'Perform error checking...
                 If System.IO.Directory.Exists(txtTemplates.Text) Then
 
                     'Save what is there...
                     If txtTemplates.Text.Substring(txtTemplates.Text.Length - 1, 1) <> "\" Then
-                        ' This assignment raises txtReport_TextChanged, which sets tempChanged and
-                        ' dirty again. The lines below clear tempChanged.
+                        ' This assignment raises txtTemplates_TextChanged, which sets
+                        ' templatesChanged and dirty again. The lines below clear it.
                         txtTemplates.Text = txtTemplates.Text + "\"
                     End If
 
                     IfKey.saveString("Templates", txtTemplates.Text)
 
-                    tempChanged = False
+                    templatesChanged = False
                 Else
                     'Inform the user that the given directory was not found...
                     MsgBox("Folder not found" + vbNewLine + vbNewLine + txtTemplates.Text, MsgBoxStyle.Critical, "Renlavik")
                     success = False
                 End If
-                tempChanged = False
+                templatesChanged = False
             End If
 
             If inboxChanged Then
@@ -224,8 +224,8 @@ Friend Class frmOptions
         Return success
     End Function
 
-    Private Sub txtReport_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtTemplates.TextChanged
-        tempChanged = True
+    Private Sub txtTemplates_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtTemplates.TextChanged
+        templatesChanged = True
         setDirty()
     End Sub
 
@@ -277,7 +277,7 @@ Friend Class frmOptions
         txtTemplates.Text = templatesLoc
 
         dBChanged = False
-        tempChanged = False
+        templatesChanged = False
         inboxChanged = False
         sentChanged = False
 

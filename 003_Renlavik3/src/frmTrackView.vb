@@ -59,7 +59,7 @@ Public Class frmTrackView
             str = str & " AND e.proj_id = " & m_filter
         End If
 
-        rst = ifdb.OpenRecordset(str)
+        rst = IfDb.OpenRecordset(str)
         For i = 0 To RecordCount(rst) - 1
             ' Each row's Tag is its own Collection keyed by "type", the item id, "entryid" or
             ' "loc", "projid", "sortdate" and "createditem".
@@ -108,7 +108,7 @@ Public Class frmTrackView
             ' This compares against the last subitem added above. A mail counts as created here
             ' when the current user is the recipient of an incoming mail or the sender of an
             ' outgoing one.
-            col.Add(SafeCurrentUser.Name = lvwSubItem.Text, "createditem")
+            col.Add(safeCurrentUser.Name = lvwSubItem.Text, "createditem")
             lvwItem.Tag = col
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
@@ -134,7 +134,7 @@ Public Class frmTrackView
             str = str & " AND a.proj_id = " & m_filter
         End If
 
-        rst = ifdb.OpenRecordset(str)
+        rst = IfDb.OpenRecordset(str)
         For i = 0 To RecordCount(rst) - 1
             Dim col As New Collection
             col.Add(rst.Fields(7).Value, "app_id")
@@ -192,7 +192,7 @@ Public Class frmTrackView
             str = str & " AND t.proj_id = " & m_filter
         End If
 
-        rst = ifdb.OpenRecordset(str)
+        rst = IfDb.OpenRecordset(str)
         For i = 0 To RecordCount(rst) - 1
             Dim col As New Collection
             col.Add(rst.Fields(7).Value, "task_id")
@@ -258,7 +258,7 @@ Public Class frmTrackView
             str = str & " AND n.proj_id = " & m_filter
         End If
 
-        rst = ifdb.OpenRecordset(str)
+        rst = IfDb.OpenRecordset(str)
         For i = 0 To RecordCount(rst) - 1
             Dim col As New Collection
             col.Add(rst.Fields(5).Value, "note_id")
@@ -282,7 +282,7 @@ Public Class frmTrackView
             lvwSubItem = lvwItem.SubItems.Add(rst.Fields(4).Value)
             ' A note counts as created here when its creator equals the current user's name.
             ' Double-click then opens the editable form instead of the read-only one.
-            col.Add(SafeCurrentUser.Name = lvwSubItem.Text, "createditem")
+            col.Add(safeCurrentUser.Name = lvwSubItem.Text, "createditem")
             lvwItem.Tag = col
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
@@ -305,7 +305,7 @@ Public Class frmTrackView
             str = str & " AND d.proj_id = " & m_filter
         End If
 
-        rst = ifdb.OpenRecordset(str)
+        rst = IfDb.OpenRecordset(str)
         For i = 0 To RecordCount(rst) - 1
             Dim col As New Collection
             col.Add(rst.Fields(6).Value, "doc_id")
@@ -326,7 +326,7 @@ Public Class frmTrackView
             col.Add(Format(rst.Fields(2).Value, "yyyymmddhhmmss"), "sortdate")
             lvwItem.SubItems.Add(rst.Fields(4).Value)
             ' A document counts as created here when its author equals the current user's name.
-            col.Add(SafeCurrentUser.Name = CStr(rst.Fields(4).Value), "createditem")
+            col.Add(safeCurrentUser.Name = CStr(rst.Fields(4).Value), "createditem")
             lvwItem.Tag = col
             lvwTracks.Items.Add(lvwItem)
             rst.MoveNext()
@@ -452,7 +452,7 @@ err:
         If MsgBox("Are you sure you want to delete the tracking data for this email?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Renlavik") = MsgBoxResult.Yes Then
             ' The selected row's Tag supplies mail_id; the entryid read here drives both the
             ' Outlook delete and the database delete.
-            rst = ifdb.OpenRecordset("SELECT entryid FROM email WHERE mail_id = " & _
+            rst = IfDb.OpenRecordset("SELECT entryid FROM email WHERE mail_id = " & _
                                  lvwTracks.SelectedItems(0).Tag.Item("mail_id"))
             On Error Resume Next
             mailItem = clsAddin.OlNS.GetItemFromID(rst.Fields(0).Value, OlPublicMailFolder.StoreID)
@@ -461,7 +461,7 @@ err:
             End If
             ' This deletes every email tracking row with this entryid, not only the selected
             ' mail_id.
-            ifdb.Execute("DELETE * FROM email WHERE entryid = '" & rst.Fields(0).Value & "'")
+            IfDb.Execute("DELETE * FROM email WHERE entryid = '" & rst.Fields(0).Value & "'")
         End If
 
         RefreshView()
@@ -474,14 +474,14 @@ err:
         Dim rst As DAO.Recordset
 
         If MsgBox("Are you sure you want to delete the tracking data for this appoinment?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Renlavik") = MsgBoxResult.Yes Then
-            rst = ifdb.OpenRecordset("SELECT entryid FROM appointment WHERE app_id = " & _
+            rst = IfDb.OpenRecordset("SELECT entryid FROM appointment WHERE app_id = " & _
                                  lvwTracks.SelectedItems(0).Tag.Item("app_id"))
             On Error Resume Next
             appItem = clsAddin.OlNS.GetItemFromID(rst.Fields(0).Value, OlPublicCalendarFolder.StoreID)
             If Not appItem Is Nothing Then
                 appItem.Delete()
             End If
-            ifdb.Execute("DELETE * FROM appointment WHERE entryid = '" & rst.Fields(0).Value & "'")
+            IfDb.Execute("DELETE * FROM appointment WHERE entryid = '" & rst.Fields(0).Value & "'")
         End If
 
         RefreshView()
@@ -494,14 +494,14 @@ err:
         Dim rst As DAO.Recordset
 
         If MsgBox("Are you sure you want to delete the tracking data for this task?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Renlavik") = MsgBoxResult.Yes Then
-            rst = ifdb.OpenRecordset("SELECT entryid FROM task WHERE task_id = " & _
+            rst = IfDb.OpenRecordset("SELECT entryid FROM task WHERE task_id = " & _
                                  lvwTracks.SelectedItems(0).Tag.Item("task_id"))
             On Error Resume Next
             taskItem = clsAddin.OlNS.GetItemFromID(rst.Fields(0).Value, OlPublicTaskFolder.StoreID)
             If Not taskItem Is Nothing Then
                 taskItem.Delete()
             End If
-            ifdb.Execute("DELETE * FROM task WHERE entryid = '" & rst.Fields(0).Value & "'")
+            IfDb.Execute("DELETE * FROM task WHERE entryid = '" & rst.Fields(0).Value & "'")
         End If
 
         RefreshView()
@@ -515,7 +515,7 @@ err:
         If MsgBox("Are you sure you want to delete this note?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Renlavik") = MsgBoxResult.Yes Then
             str = "DELETE * FROM notitie WHERE note_id = " & _
                   lvwTracks.SelectedItems(0).Tag.Item("note_id")
-            ifdb.Execute(str)
+            IfDb.Execute(str)
         End If
 
         RefreshView()
@@ -524,7 +524,7 @@ err:
 
     Private Sub deleteDoc()
         If MsgBox("Are you sure you want to delete the tracking data for this document?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Renlavik") = MsgBoxResult.Yes Then
-            ifdb.Execute("DELETE * FROM document WHERE doc_id = " & _
+            IfDb.Execute("DELETE * FROM document WHERE doc_id = " & _
                                      lvwTracks.SelectedItems(0).Tag.Item("doc_id"))
         End If
 
@@ -559,7 +559,7 @@ err:
         str = clsAddin.OfCmbBarCompany.Text
         ' The company name is passed as a query parameter. A name containing quotes is therefore
         ' compared as plain text.
-        qdf = ifdb.CreateQueryDef("", "PARAMETERS pName Text(255); SELECT comp_id FROM company WHERE name = pName")
+        qdf = IfDb.CreateQueryDef("", "PARAMETERS pName Text(255); SELECT comp_id FROM company WHERE name = pName")
         qdf.Parameters("pName").Value = str
         rst = qdf.OpenRecordset()
         If RecordCount(rst) > 0 Then
@@ -584,7 +584,7 @@ err:
             m_projIds.Remove(1)
         Next
 
-        rst = ifdb.OpenRecordset("SELECT proj_id, name FROM project")
+        rst = IfDb.OpenRecordset("SELECT proj_id, name FROM project")
         For i = 0 To RecordCount(rst) - 1
             lstProjects.Items.Add(CStr(rst.Fields(1).Value))
             m_projIds.Add(CInt(rst.Fields(0).Value))
